@@ -1,0 +1,54 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PanelLogo As System.Windows.Forms.Panel
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PicStart As System.Windows.Forms.PictureBox
+    Friend WithEvents PicUserGuide As System.Windows.Forms.PictureBox
+    Friend WithEvents PicOptions As System.Windows.Forms.PictureBox
+    Friend WithEvents PicLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents PanelOptions As System.Windows.Forms.Panel
+    Friend WithEvents FrameLogon As System.Windows.Forms.GroupBox
+    Friend WithEvents ListLogon As System.Windows.Forms.ListBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents ButtonStartActivities As System.Windows.Forms.Button
+    Friend WithEvents CheckActivity As System.Windows.Forms.CheckedListBox
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents ButtonCheckAll As System.Windows.Forms.Button
+    Friend WithEvents ButtonUncheckAll As System.Windows.Forms.Button
+    Friend WithEvents LabelTrial As System.Windows.Forms.Label
+    Friend WithEvents Timer_Frame As System.Windows.Forms.Timer
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents ButtonSelectMainMenu As System.Windows.Forms.Button
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents ButtonAddStudent As System.Windows.Forms.Button
+    Friend WithEvents TextAddStudent As System.Windows.Forms.TextBox
+    Friend WithEvents DeleteStudent As System.Windows.Forms.Button
+    Friend WithEvents studentlist As System.Windows.Forms.ListBox
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents ButtonScanMainMenu As System.Windows.Forms.Button
+    Friend WithEvents LabelStudentMusic As System.Windows.Forms.Label
+    Friend WithEvents ButtonSaveScan As System.Windows.Forms.Button
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioBackgroundMusicOFF As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioBackgroundMusicON As System.Windows.Forms.RadioButton
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents ButtonSpeedMainMenu As System.Windows.Forms.Button
+    Friend WithEvents LabelStudentSpeed As System.Windows.Forms.Label
+    Friend WithEvents ButtonSaveSpeed As System.Windows.Forms.Button
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents pb2 As System.Windows.Forms.PictureBox
+    Friend WithEvents pb4 As System.Windows.Forms.PictureBox
+    Friend WithEvents pb3 As System.Windows.Forms.PictureBox
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupPromptImages As System.Windows.Forms.GroupBox
+End Class
