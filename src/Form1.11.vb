@@ -314,7 +314,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAddStudent.Click
 
         ' These are the starting options given to every new student before their options file is
         ' written.

@@ -301,6 +301,7 @@ Partial Public Class Form1
                     DominoPusherSound_right_to_left.PlayLooping()
                     move_JLSgraphic_Until(domino_pusher, "LEFT", -230, setKillCycles)
                     move_JLSgraphic_Until(domino_pusher, "RIGHT", block_left - domino_pusher.Width, setKillCycles)
+                    DominoPusherSound_right_to_left.Stop()
                     'do restart at bottom right
                     Timer_Frame.Stop()
                     ToySound_right_to_left.SoundLocation = appPath & "domino_pusher_sound.wav"
