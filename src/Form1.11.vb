@@ -316,17 +316,10 @@ Partial Public Class Form1
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAddStudent.Click
 
-        ' These are the starting options given to every new student before their options file is
-        ' written.
-        setBackgroundMusic = 1
-        setKillCycles = 102400
-        Me.changeKillCycle = 102400
-
         Dim temp As String
         ' The name is trimmed before the empty and duplicate checks, so names that differ only in
         ' surrounding spaces count as the same.
         TextAddStudent.Text = LTrim(RTrim(TextAddStudent.Text))
-        setStudentName = TextAddStudent.Text
 
         If Len(TextAddStudent.Text) = 0 Then
             MsgBox("Please enter a student name", vbOKOnly, "Animated Toys")
@@ -337,6 +330,13 @@ Partial Public Class Form1
             MsgBox("Student already exists", vbOKOnly, "Animated Toys")
             Exit Sub
         End If
+
+        ' These are the starting options given to every new student before their options file is
+        ' written. A refused name leaves the selected student's options as they are.
+        setStudentName = TextAddStudent.Text
+        setBackgroundMusic = 1
+        setKillCycles = 102400
+        Me.changeKillCycle = 102400
 
         Dim idnumber As Integer
         ' Ids start at 1111 and take the first number with no existing options file. Str(1111)

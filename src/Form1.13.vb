@@ -31,8 +31,25 @@ Partial Public Class Form1
             switchIntegers(songArray(i), songArray(Int(NumBackgroundSongs * Rnd()) + 1))
         Next i
 
+        ' Gives the toys' picture boxes their handles now: see Form1_Layout.
+        For Each box In {pb2, pb3, pb4, pb5, PicSwitch}
+            Dim handle As IntPtr = box.Handle
+        Next
+
         Calculate_Initial_Speed()
         show_main_menu()
+    End Sub
+
+    ''' <summary>
+    ''' .NET sizes an AutoSize picture box as soon as its image is set, and the toys read that size
+    ''' while the box is still hidden. Mono sizes visible boxes only: a box with a handle asks the
+    ''' form for an "AutoSize" layout when its image changes, and here the hidden ones are sized.
+    ''' </summary>
+    Private Sub Form1_Layout(ByVal sender As Object, ByVal e As System.Windows.Forms.LayoutEventArgs) Handles Me.Layout
+        If e.AffectedProperty <> "AutoSize" Then Exit Sub
+        For Each box In {pb2, pb3, pb4, pb5, PicSwitch}
+            If box.SizeMode = PictureBoxSizeMode.AutoSize AndAlso box.Image IsNot Nothing Then box.Size = box.Image.Size
+        Next
     End Sub
 
     ''' <summary>

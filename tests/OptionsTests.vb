@@ -26,9 +26,11 @@ Public Class OptionsTests
                         h.Click(h.Form.ButtonAddStudent)
                         h.Form.TextAddStudent.Text = "ann"
                         h.Click(h.Form.ButtonAddStudent)
-                        Application.DoEvents()
                         Assert.Equal({"Please enter a student name", "Student already exists"}, h.Messages)
                         Assert.False(File.Exists(Harness.Folder & "student_1113_options.lgn"))
+                        ' The refused names leave Ann's own options as they were.
+                        h.Click(h.Form.ButtonSaveScan)
+                        Assert.Equal({"Ann", " 1112", " 102400"}, Harness.Lines(AnnFile).Take(3))
                     End Sub)
     End Sub
 
@@ -62,7 +64,6 @@ Public Class OptionsTests
                         Assert.DoesNotContain("Ann", h.Form.studentlist.Items.Cast(Of String)())
                         Assert.Equal("Teacher", h.Form.studentlist.Text)
                         h.Click(h.Form.DeleteStudent)
-                        Application.DoEvents()
                         Assert.Equal({"The Teacher can't be deleted"}, h.Messages)
                         Assert.True(File.Exists(Harness.Folder & "student_1111_options.lgn"))
                     End Sub)
@@ -133,7 +134,6 @@ Public Class OptionsTests
                         h.Click(h.Form.Button5)
                         h.Form.labelSwitchInterval.Text = "0"
                         h.Click(h.Form.ButtonIntervalMinus)
-                        Application.DoEvents()
                         Assert.Equal(2, h.Messages.Count)
                         Assert.StartsWith("Error: You chose to display a custom graphic", h.Messages(0))
                         Assert.Equal("0", h.Form.labelSwitchInterval.Text)
@@ -150,7 +150,6 @@ Public Class OptionsTests
                             box.Checked = False
                         Next
                         h.Click(h.Form.Button9)
-                        Application.DoEvents()
                         Assert.Equal({"At least one prompt has to be checked off"}, h.Messages)
                         h.Form.Check_Audio_Prompt_5.Checked = True
                         h.Click(h.Form.Button9)
@@ -168,7 +167,6 @@ Public Class OptionsTests
                         h.Click(h.Form.ButtonAudioReset)
                         Assert.False(File.Exists(Harness.Folder & "student_audioprompt_1112.wav"))
                         h.Click(h.Form.ButtonAudioReset)
-                        Application.DoEvents()
                         Assert.Equal({"The custom audio prompt has been cleared", "No custom audio prompt was set"}, h.Messages)
                     End Sub)
     End Sub
@@ -191,7 +189,6 @@ Public Class OptionsTests
                         Pick(h, "Ann", 6)
                         h.Click(h.Form.Button10)
                         h.Click(h.Form.Button11)
-                        Application.DoEvents()
                         Assert.Equal({"No data collected for student Ann", "No data collected for student Ann"}, h.Messages)
                     End Sub)
     End Sub

@@ -11,6 +11,15 @@ Public Class StartupTests
     End Sub
 
     <Fact>
+    Public Sub HiddenToyPictureTakesItsImageSize()
+        Harness.Run(Sub(h)
+                        h.Form.pb3.Image = Drawing.Image.FromFile(Harness.Folder & "book_base.jpg")
+                        Assert.False(h.Form.pb3.Visible)
+                        Assert.Equal(New Drawing.Size(400, 500), h.Form.pb3.Size)
+                    End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SyncSoundReturnsOnceItsClipHasPlayed()
         Harness.Run(Sub(h)
                         Dim started = DateTime.Now
