@@ -77,7 +77,5 @@ Public Class Harness
         If Not Form.IsDisposed Then Form.Close()
         Form.Dispose()
         Application.DoEvents()
-        ' Lets the sound player's own threads finish before the next test or the end of the run.
-        Thread.Sleep(200)
     End Sub
 End Class
