@@ -56,8 +56,11 @@ Partial Public Class Form1
     ''' Enter is switch 1 and counts as a mouse press, once until it is released. Space is switch
     ''' 2, on to the next toy, and Esc goes back to the toy menu. In the toy menu itself the keys
     ''' are the menu's own, so that an Esc there does not end the next session before it starts.
+    ''' Under Mono a hidden control keeps the focus, as Start Playing does during a session: keys
+    ''' are then the form's alone, so that none clicks a control that can't be seen.
     ''' </summary>
     Private Sub Form1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        e.SuppressKeyPress = ActiveControl IsNot Nothing AndAlso Not ActiveControl.Visible
         If FrameLogon.Visible Then Exit Sub
         If e.KeyCode = Keys.Enter Then picbox_Mousedown()
         If e.KeyCode = Keys.Space Then pressed_a = True
@@ -65,6 +68,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Form1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
+        e.Handled = ActiveControl IsNot Nothing AndAlso Not ActiveControl.Visible
         If e.KeyCode = Keys.Enter Then up_clicked = True
     End Sub
 

@@ -29,8 +29,9 @@ Public Class Harness
                                 End Try
                             End Sub)
         t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
         t.Start()
-        t.Join()
+        If Not t.Join(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("The test did not end within two minutes")
         If failure IsNot Nothing Then failure.Throw()
     End Sub
 
@@ -53,15 +54,25 @@ Public Class Harness
         Next
     End Sub
 
+    ' A click takes the focus, as the mouse's does.
     Public Sub Click(ByVal target As Control)
+        If target.CanSelect Then target.Select()
         Raise(target, "OnClick", EventArgs.Empty)
     End Sub
 
+    ' A key goes as the keyboard's does while a toy waits in Application.DoEvents: Mono hands its
+    ' key messages to the focused control's window procedure, which shows them to the form first.
     ' While a message box is open, a key goes to the box, not to the form.
     Public Sub Key(ByVal k As Keys, Optional ByVal release As Boolean = True)
         If Application.OpenForms.Count > 1 Then Exit Sub
-        Raise(Form, "OnKeyDown", New KeyEventArgs(k))
-        If release Then Raise(Form, "OnKeyUp", New KeyEventArgs(k))
+        Dim focused As Control = If(Form.ActiveControl, Form)
+        Send(focused, &H100, k)
+        If release Then Send(focused, &H101, k)
+    End Sub
+
+    Private Shared Sub Send(ByVal target As Control, ByVal id As Integer, ByVal k As Keys)
+        Dim m = Message.Create(target.Handle, id, New IntPtr(k), IntPtr.Zero)
+        GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {m})
     End Sub
 
     Public Shared Sub Raise(ByVal target As Control, ByVal onEvent As String, ByVal e As EventArgs)

@@ -1,10 +1,10 @@
 Public Class ToyTests
 
     ' A student at a low speed (1000 kill cycles) with background music, a prompt every second,
-    ' presses taken at any time, all seven audio prompts and one switch.
-    Public Shared Sub AddPlayer()
+    ' presses taken at any time, all seven audio prompts and one switch, or two.
+    Public Shared Sub AddPlayer(Optional ByVal switches As String = "1")
         File.WriteAllLines(Harness.Folder & "student_1112_options.lgn",
-            {"Player", "1112", "1000", "1", "1", "", "1", "1", "1", "1", "1", "1", "1", "1", "1", "2"})
+            {"Player", "1112", "1000", "1", "1", "", "1", switches, "1", "1", "1", "1", "1", "1", "1", "2"})
     End Sub
 
     ' Logs the player on, checks the given toys, starts with the first of them and plays one pass.
@@ -104,13 +104,22 @@ Public Class ToyTests
                     End Sub)
     End Sub
 
-    <Fact>
-    Public Sub SpaceMovesOnToTheNextToy()
+    ' Two presses on the cars, Space, the three presses of the trains, and Space again: with two
+    ' switches the trains play again once they end, until Space.
+    <Theory>
+    <InlineData("1")>
+    <InlineData("2")>
+    Public Sub SpaceMovesOnToTheNextToy(ByVal switches As String)
         Harness.Run(Sub(h)
-                        AddPlayer()
-                        Play(h, Function() If(h.Form.currentActivity = "Toy Cars", Keys.Space, Keys.Enter), False, 4, 9)
+                        AddPlayer(switches)
+                        Play(h, Function()
+                                    Dim presses = globvars.statsNumGoodPresses
+                                    Return If((h.Form.currentActivity = "Toy Cars" AndAlso presses >= 2) OrElse presses >= 5, Keys.Space, Keys.Enter)
+                                End Function, False, 4, 9)
                         Assert.Equal("Toy Trains", h.Form.currentActivity)
-                        Assert.Contains("Total Number of Appropriate Presses  =   3", Harness.Lines("stats_1112_student.txt"))
+                        Dim stats = Harness.Lines("stats_1112_student.txt")
+                        Assert.Contains("Number of Toys Played With =   2", stats)
+                        Assert.Contains("Total Number of Appropriate Presses  =   5", stats)
                     End Sub)
     End Sub
 
