@@ -45,7 +45,7 @@ Partial Public Class Form1
 		If parm_direction = "RIGHT" Then
 			For x = 1 To parm_JLSgraphic.Width
 				g.DrawImage(bmp, parm_JLSgraphic.X + x, parm_JLSgraphic.Y, parm_JLSgraphic.Width - x, parm_JLSgraphic.Height)
-				g.FillRectangle(bgBrush, x, parm_JLSgraphic.Y, 1, parm_JLSgraphic.Height) 'black line vertical
+				g.FillRectangle(bgBrush, parm_JLSgraphic.X + x - 1, parm_JLSgraphic.Y, 1, parm_JLSgraphic.Height) 'black line vertical
 				kill_time(parm_killtime, 1)
 			Next
 		End If
@@ -92,7 +92,7 @@ Partial Public Class Form1
 		If parm_direction = "DOWN" Then
 			For i = parm_JLSgraphic.Height To 1 Step -1
 				g.DrawImage(bmp, parm_JLSgraphic.X, parm_JLSgraphic.Y + i, parm_JLSgraphic.Width, parm_JLSgraphic.Height - i)
-				g.FillRectangle(Brushes.Black, parm_JLSgraphic.X, parm_JLSgraphic.Height + i, parm_JLSgraphic.Width, 1) 'black horizontal line
+				g.FillRectangle(Brushes.Black, parm_JLSgraphic.X, parm_JLSgraphic.Y + i - 1, parm_JLSgraphic.Width, 1) 'black horizontal line
 				kill_time(parm_killtime, 1)
 			Next
 
@@ -100,7 +100,7 @@ Partial Public Class Form1
 		If parm_direction = "RIGHT" Then
 			For x = parm_JLSgraphic.Width To 1 Step -1
 				g.DrawImage(bmp, parm_JLSgraphic.X + x, parm_JLSgraphic.Y, parm_JLSgraphic.Width - x, parm_JLSgraphic.Height)
-				g.FillRectangle(Brushes.Black, x, parm_JLSgraphic.Y, 1, parm_JLSgraphic.Height) 'black line vertical
+				g.FillRectangle(Brushes.Black, parm_JLSgraphic.X + x - 1, parm_JLSgraphic.Y, 1, parm_JLSgraphic.Height) 'black line vertical
 				kill_time(parm_killtime, 1)
 			Next
 		End If
@@ -561,6 +561,8 @@ Partial Public Class Form1
 			Loop
 		End If
 		bmp.Dispose()
+		bmp2.Dispose()
+		g.Dispose()
 	End Sub
 	Private Sub move_together_JLSgraphic_PB_Until(ByRef parm_JLSgraphic As JLSgraphic, ByRef parm_pb As PictureBox, ByVal parm_direction As String, ByVal parm_until As Integer, ByVal parm_killtime As Double)
 		Dim g As Graphics

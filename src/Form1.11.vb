@@ -289,6 +289,7 @@ Partial Public Class Form1
                     parm_JLSsprite.currentFrame = parm_JLSsprite.numFrames
                 End If
             End If
+            If parm_pb.Image IsNot Nothing Then parm_pb.Image.Dispose()
             parm_pb.Image = Image.FromFile(parm_JLSsprite.filename & "_" & LTrim(RTrim(CStr(parm_JLSsprite.currentFrame))) & "." & parm_JLSsprite.extension)
 
             Application.DoEvents()
@@ -791,7 +792,8 @@ Exitfor:
 
     Sub write_stats()
 
-        ' Nothing is recorded for id 1111, which is the first id handed out to a new student.
+        ' Nothing is recorded for id 1111, the Teacher's, which the first start writes before any
+        ' student can be added.
         If setStudentId = 1111 Then
             Exit Sub
         End If
@@ -838,9 +840,9 @@ Exitfor:
 
         Dim durationSeconds, durationMinutes As Integer
 
-        ' Minutes are the whole minutes, and seconds are the remainder rounded. Example: 125.4
-        ' seconds gives 2 minutes and 5 seconds.
-        durationSeconds = CInt(activityDuration.TotalSeconds() Mod 60)
+        ' Minutes are the whole minutes, and seconds the whole seconds of the remainder. Example:
+        ' 125.7 seconds gives 2 minutes and 5 seconds.
+        durationSeconds = CInt(Int(activityDuration.TotalSeconds() Mod 60))
         durationMinutes = CInt(Int(activityDuration.TotalSeconds() / 60))
 
         sw1.WriteLine("Session Duration = " & Str(durationMinutes) & " minutes and " & Str(durationSeconds) & " seconds")

@@ -178,6 +178,7 @@ Partial Public Class Form1
         'If they press cancel on the file dialog then do nothing
         If newName <> "" Then
             ' Image.FromFile keeps the file locked while this image is in use.
+            If PicPromptImage6.Image IsNot Nothing Then PicPromptImage6.Image.Dispose()
             PicPromptImage6.Image = Image.FromFile(newName)
             ' Puts the label back to the saved interval, so unsaved plus/minus changes are dropped
             ' when a picture is added.
@@ -212,7 +213,6 @@ Partial Public Class Form1
             setSwitchImageNumber = 5
         End If
         If RadioButton6.Checked Then
-            setSwitchImageNumber = 6
 
             ' ****** WHAT IF THE USER CLICKS ON THE CUSTOM PIC BUTTON BUT THEY HAVE NOT YET  ADDED A
             ' CUSTOM PROMPT SWITCH PIC ?
@@ -221,6 +221,7 @@ Partial Public Class Form1
                 "Click on the 'Add your own prompt picture' button to add a custom prompt picture", MsgBoxStyle.OkOnly, "Animated Toys")
                 Exit Sub
             End If
+            setSwitchImageNumber = 6
 
         End If
 
@@ -284,6 +285,7 @@ Partial Public Class Form1
         ' Clears the custom picture and moves the choice back to picture 1, so the custom button
         ' is not left selected without a file. The saved options change only when Button5 is
         ' pressed.
+        If PicPromptImage6.Image IsNot Nothing Then PicPromptImage6.Image.Dispose()
         PicPromptImage6.Image = Nothing
         customSwitchImageFileName = ""
         RadioButton1.Checked = True

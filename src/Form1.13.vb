@@ -240,6 +240,7 @@ killIT:
             songDX = Nothing
         End If
         MP1_is_playing = False
+        pb3.Image.Dispose()
         pb3.Image = Nothing
         Sound.Stop()
 

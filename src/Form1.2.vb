@@ -34,9 +34,13 @@ Partial Public Class Form1
         pb3.Visible = False
         pb4.Visible = False
         pb5.Visible = False
+        If pb2.Image IsNot Nothing Then pb2.Image.Dispose()
         pb2.Image = Nothing
+        If pb3.Image IsNot Nothing Then pb3.Image.Dispose()
         pb3.Image = Nothing
+        If pb4.Image IsNot Nothing Then pb4.Image.Dispose()
         pb4.Image = Nothing
+        If pb5.Image IsNot Nothing Then pb5.Image.Dispose()
         pb5.Image = Nothing
         'clear out the global pressed variable
         PicSwitch.Visible = False
@@ -218,6 +222,7 @@ Partial Public Class Form1
             drawing.DrawImage(block, loop_cntr, block_top + block_top_offset + 1)
             drawing.DrawImage(block, loop_cntr, block_top + block_top_offset + 230 + 1)
         Next
+        block.Dispose()
 
 #End Region
 

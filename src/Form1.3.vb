@@ -91,6 +91,7 @@ Partial Public Class Form1
         For i1 = g_bl_car_right.X To s_bl_mallet_right.X
             g1.DrawImage(g, i1, g_bl_car_right.Y + g_bl_car_right.Height + 1)
         Next
+        g.Dispose()
 
 
         ' The stop sign sits 200 px left of the point where the car would reach the mallet. Step 1
@@ -112,6 +113,7 @@ Partial Public Class Form1
         For i1 = s_gn_mallet_left.X + s_gn_mallet_left.Width + 1 To s_bl_mallet_right.X
             g1.DrawImage(g, i1, g_gn_car_left.Y + g_gn_car_left.Height + 1)
         Next
+        g.Dispose()
 
 
         ' This light belongs to the left-moving car. It starts red and is toggled at step 3.
@@ -787,6 +789,7 @@ end_loop:
 
         g1.Clear(System.Drawing.Color.Black)
         g1.Dispose()
+        g.Dispose()
         sound1.Dispose()
         sound1 = Nothing
         whistle1.Dispose()

@@ -82,11 +82,14 @@ Partial Public Class Form1
         init_JLSgraphic(bumpers(2), appPath & "marble_bumpers_slash.png", Me.Width - 200, balls(4).Y - 24, "", "")
 
 
-        Dim fill_brush As TextureBrush = New TextureBrush(New Bitmap(appPath & "marble_barrier_fill.jpg"))
+        Dim fill_bitmap As New Bitmap(appPath & "marble_barrier_fill.jpg")
+        Dim fill_brush As TextureBrush = New TextureBrush(fill_bitmap)
         ' A 150-pixel band centred vertically, from just right of the top mallet to 30 pixels left
         ' of the top bumper. On a 768-pixel form it spans y 309 to 459.
         Dim fill_window As Rectangle = New Rectangle(left_mallet_1_sprite.Width + 1, Me.Height / 2 - 75, bumpers(1).X - left_mallet_1_sprite.Width - 30, 150)
         g.FillRectangle(fill_brush, fill_window)
+        fill_brush.Dispose()
+        fill_bitmap.Dispose()
 
         For j = 1 To 5
             ActivateSwitchPrompt()
@@ -108,7 +111,7 @@ Partial Public Class Form1
             If setBackgroundMusic = 1 Then music.Pause()
 
             'Play - LEFT -----------------------------------------------------------------
-            If (j = 1) Or (j = 3) Then
+            If (j = 1) Or (j = 3) Or (j = 5) Then
 
                 Sound.Stop()
                 sound_mallet_swing.SoundLocation = appPath & "marble_mallet_swing.wav"
@@ -299,6 +302,7 @@ Partial Public Class Form1
         ' Twenty 2-pixel lines, each one pixel lower and darker, form a shaded track. i = 1 gives
         ' (251, 221, 251) and i = 20 gives (175, 145, 175).
         For i = 1 To 20
+            thick_pen.Dispose()
             thick_pen = New Pen(Color.FromArgb(255, 255 - (i * 4), 225 - (i * 4), 255 - (i * 4)), 2)
             top_start_y = top_start_y + 1
             top_end_y = top_end_y + 1
@@ -308,6 +312,7 @@ Partial Public Class Form1
             g.DrawLine(thick_pen, top_start_x, top_start_y, top_end_x, top_end_y)
         Next
 
+        thick_pen.Dispose()
         thick_pen = New Pen(Color.FromArgb(255, 0, 0, 0), 10)
 
         Dim bottom_start_x As Single = 300
@@ -321,6 +326,7 @@ Partial Public Class Form1
         Dim bottom_flat_end_y As Single = bottom_start_y
 
         For i = 1 To 20
+            thick_pen.Dispose()
             thick_pen = New Pen(Color.FromArgb(255, 255 - (i * 4), 225 - (i * 4), 255 - (i * 4)), 2)
             bottom_start_y = bottom_start_y + 1
             bottom_end_y = bottom_end_y + 1
@@ -329,6 +335,7 @@ Partial Public Class Form1
             g.DrawLine(thick_pen, bottom_flat_start_x, bottom_flat_start_y, bottom_flat_end_x, bottom_flat_end_y)
             g.DrawLine(thick_pen, bottom_start_x, bottom_start_y, bottom_end_x, bottom_end_y)
         Next
+        thick_pen.Dispose()
 
         Dim penguin_walking As SoundPlayer = New SoundPlayer()
         Dim sliding_bottom As SoundPlayer = New SoundPlayer()

@@ -749,11 +749,13 @@ Exit_Sub:
         ' Draws 10 circles around the base centre with r = 1, 11, ..., 91. Alpha falls from 254 to
         ' 164 as the diameter grows from 782 to 962.
         For r As Integer = 1 To 100 Step 10
+            skycolor.Dispose()
             skycolor = New Pen(Color.FromArgb(255 - r, 0, 51, 153), 10)
 
             g.DrawEllipse(skycolor, y_position - 390 - r, persp_factor - 390 - r, 780 + r * 2, 780 + r * 2)
 
         Next
+        skycolor.Dispose()
 
         'intialize switch
         initSwitchPrompt(0, 0, False)
@@ -844,7 +846,7 @@ Exit_Sub:
                 soundeffect = Nothing
 
                 ' The banger goes back to its starting edge of the base, ready to be used again.
-                move_JLSgraphic_Until(shaker(bell_num), "LEFT", pb3.Left, setKillCycles)
+                move_JLSgraphic_Until(shaker(bell_num), "LEFT", pb3.Left + pb3.Width - shaker(bell_num).Width, setKillCycles)
 
             End If
 
@@ -877,7 +879,7 @@ Exit_Sub:
                 soundeffect.Dispose()
                 soundeffect = Nothing
 
-                move_JLSgraphic_Until(shaker(bell_num), "UP", pb3.Top, setKillCycles)
+                move_JLSgraphic_Until(shaker(bell_num), "UP", pb3.Top + pb3.Height - shaker(bell_num).Height, setKillCycles)
 
             End If
 

@@ -779,11 +779,14 @@ out_colors:
         block_y(8) = block_y(1) - graphic_blocks(3).Height - graphic_blocks(8).Height + 8
 
         ' draw the floor texture
-        texture = New TextureBrush(New Bitmap(appPath & "blocks_floor.jpg"))
+        Dim floor As New Bitmap(appPath & "blocks_floor.jpg")
+        texture = New TextureBrush(floor)
         ' The strip starts at the chest's bottom edge and runs 1100 px right, under the whole
         ' house.
         rect = New Rectangle(pb3.Left + 1, pb3.Top + pb3.Height, 1100, 26)
         g.FillRectangle(texture, rect)
+        texture.Dispose()
+        floor.Dispose()
 
         'chain
         init_JLSgraphic(green_chain, appPath & "blocks_chain.png", graphic_blocks(1).X + (graphic_blocks(1).Width - 30) / 2, -1000, "", "")

@@ -244,6 +244,7 @@ killIT:
 
 killIT:
 
+        pb3.Image.Dispose()
         pb3.Image = Nothing
         Sound.Stop()
         pageMoveSound.Dispose()

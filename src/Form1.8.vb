@@ -679,7 +679,8 @@ CalibrationTry1:
         busy_box_length = 900
         busy_box_height = 582
 
-        prog_brush = New TextureBrush(New Bitmap(appPath & "aobj_brush_black.jpg"))
+        Dim prog_bitmap As New Bitmap(appPath & "aobj_brush_black.jpg")
+        prog_brush = New TextureBrush(prog_bitmap)
 
 
         Dim myPen As Pen
@@ -795,6 +796,7 @@ CalibrationTry1:
                         green = rnd_generator.Next(150, 255)
                         blue = rnd_generator.Next(150, 255)
                     End If
+                    myPen.Dispose()
                     myPen = New Pen(Color.FromArgb(255, red, green, blue), 10)
 
                     kill_time(setKillCycles, 6)
@@ -823,6 +825,7 @@ CalibrationTry1:
                 ' Erase by redrawing the same rings in black with the same 10-px pen, largest
                 ' first.
                 For cirrad = 209 To 1 Step -1
+                    myPen.Dispose()
                     myPen = New Pen(Color.FromArgb(255, 0, 0, 0), 10)
                     kill_time(setKillCycles, 6)
                     myRect = New Rectangle(CInt(start_x_pixel_array(i) - cirrad / 2), CInt(start_y_pixel_array(i) - cirrad / 2), cirrad, cirrad)
@@ -908,6 +911,7 @@ CalibrationTry1:
                         green = rnd_generator.Next(150, 255)
                         blue = rnd_generator.Next(150, 255)
                     End If
+                    myPen.Dispose()
                     myPen = New Pen(Color.FromArgb(255, red, green, blue), 1)
 
                     kill_time(setKillCycles, 6)
@@ -943,6 +947,7 @@ CalibrationTry1:
                 ' 210 is the radar's 6 × 35 box. Black rings from 210 down to 1 px, drawn with a
                 ' 10-px pen, cover the whole sweep.
                 For cirrad = 35 * 6 To 1 Step -1
+                    myPen.Dispose()
                     myPen = New Pen(Color.FromArgb(255, 0, 0, 0), 10)
                     kill_time(setKillCycles, 6)
                     myRect = New Rectangle(CInt(start_x_pixel_array(i) - cirrad / 2), CInt(start_y_pixel_array(i) - cirrad / 2), cirrad, cirrad)
@@ -1043,6 +1048,8 @@ finished:
         Toy_Over()
         g.Clear(Color.Black)
         g.Dispose()
+        prog_brush.Dispose()
+        prog_bitmap.Dispose()
         activityStatus = "Finished the activity"
 
     End Sub

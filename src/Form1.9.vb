@@ -91,6 +91,7 @@ Partial Public Class Form1
         ' A custom image is loaded only if its file exists. Otherwise a saved choice of image 6
         ' falls back to image 1.
         If System.IO.File.Exists(customSwitchImageFileName) Then
+            If PicPromptImage6.Image IsNot Nothing Then PicPromptImage6.Image.Dispose()
             PicPromptImage6.Image = Image.FromFile(customSwitchImageFileName)
         Else
             If setSwitchImageNumber = 6 Then
@@ -157,6 +158,7 @@ Partial Public Class Form1
         ButtonSpeedMainMenu.Visible = True
         Application.DoEvents()
         bmp.Dispose()
+        graph.Dispose()
 
     End Sub
 
@@ -181,6 +183,7 @@ Partial Public Class Form1
 
         Application.DoEvents()
         bmp.Dispose()
+        graph.Dispose()
 
     End Sub
 
@@ -276,10 +279,15 @@ Partial Public Class Form1
         End If
 
         'Preload Images so user does wait as image locations change when new images clicked
+        If PicPromptImage1.Image IsNot Nothing Then PicPromptImage1.Image.Dispose()
         PicPromptImage1.Image = Image.FromFile(switchImage(1))
+        If PicPromptImage2.Image IsNot Nothing Then PicPromptImage2.Image.Dispose()
         PicPromptImage2.Image = Image.FromFile(switchImage(2))
+        If PicPromptImage3.Image IsNot Nothing Then PicPromptImage3.Image.Dispose()
         PicPromptImage3.Image = Image.FromFile(switchImage(3))
+        If PicPromptImage4.Image IsNot Nothing Then PicPromptImage4.Image.Dispose()
         PicPromptImage4.Image = Image.FromFile(switchImage(4))
+        If PicPromptImage5.Image IsNot Nothing Then PicPromptImage5.Image.Dispose()
         PicPromptImage5.Image = Image.FromFile(switchImage(5))
         setSwitchImageFilename = switchImage(setSwitchImageNumber)
 
@@ -557,6 +565,7 @@ Partial Public Class Form1
 
 
         bmp.Dispose()
+        graph.Dispose()
 
     End Sub
 
@@ -637,6 +646,7 @@ Partial Public Class Form1
             Next i
         End If
         bmp.Dispose()
+        graph.Dispose()
 
     End Sub
     Private Sub show_JLSgraphic(ByRef parm_JLSgraphic As JLSgraphic)
@@ -650,6 +660,7 @@ Partial Public Class Form1
 
         graph.DrawImage(bmp, parm_JLSgraphic.X, parm_JLSgraphic.Y, parm_JLSgraphic.Width, parm_JLSgraphic.Height)
         bmp.Dispose()
+        graph.Dispose()
     End Sub
 
     Private Sub Toy_Over()
@@ -671,6 +682,7 @@ Partial Public Class Form1
         End If
 
         If pressed_esc = True Then
+            graph.Dispose()
             Exit Sub
         End If
 
@@ -733,6 +745,7 @@ Partial Public Class Form1
             graph.DrawLine(aPen, Me.Width - i, 0, Me.Width - i + 7, Me.Height)
             kill_time(curtainKillCycles / 2, 1)
         Next i
+        aPen.Dispose()
         aPen = New Pen(Color.FromArgb(255, 0, 0, 0), 1)
         ' The second pass paints black lines from the middle back out to both edges, wiping the
         ' screen.

@@ -72,6 +72,21 @@ Public Class ToyTests
                     End Sub)
     End Sub
 
+    ' Each of the five presses of the marbles swings a mallet: the fifth too plays its step
+    ' before the toy is over.
+    <Fact>
+    Public Sub MarblesPlayAStepOnEachOfTheirFivePresses()
+        Harness.Run(Sub(h)
+                        AddPlayer()
+                        Dim ticksAfterTheFifthPress = 0
+                        Play(h, Function()
+                                    If globvars.statsNumGoodPresses = 5 AndAlso globvars.statsNumToys = 0 Then ticksAfterTheFifthPress += 1
+                                    Return Keys.Enter
+                                End Function, False, 15)
+                        Assert.True(ticksAfterTheFifthPress >= 3, "The fifth press played no step")
+                    End Sub)
+    End Sub
+
     <Fact>
     Public Sub StartingWithoutACheckedToyIsRefused()
         Harness.Run(Sub(h)
