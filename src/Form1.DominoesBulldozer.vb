@@ -14,13 +14,6 @@ Partial Public Class Form1
 
 #End Region
 
-#Region " TORBERO Properties "
-    Private d As DateTime
-    Private f As DateTime
-
-
-#End Region
-
 #Region " TORBERO Subroutines "
 
     ''' <summary>
@@ -89,7 +82,7 @@ Partial Public Class Form1
 
 #End Region
 
-#Region " New Vehicles - Not ported yet "
+#Region " Dominoes and Bulldozer "
 
     ''' <summary>
     ''' Five presses in all: four each run one animation step, and the fifth ends the activity
@@ -99,52 +92,47 @@ Partial Public Class Form1
         Dim background As Audio
         Dim domino_pusher As JLSgraphic
         Dim loop_cntr As Integer
-        Dim domino_speed As Integer = 100
+        Dim domino_spacing As Integer = 100
         Dim domino_top As JLSsprite()
         Dim domino_reverse_top As JLSsprite()
         Dim drawing As System.Drawing.Graphics
-        Dim domino_width As Integer
-        Dim domino_left As Integer
+        Dim last_domino_left As Integer
+        Dim row_right As Integer
         Dim press_ctr As Integer
         Dim press_step As Integer
-        Dim domino_check As Integer = 1
-        Dim domino_pusher_top As JLSsprite
-        Dim domino_length As Integer
+        Dim domino_mallet As JLSsprite
+        Dim domino_count As Integer
         Dim DominoPusherSound As SoundPlayer
         Dim ToySound As SoundPlayer
         Dim MalletSound As SoundPlayer
         Dim NewDomino_left_to_right As SoundPlayer
-        Dim Malllet_Sound_TL_BR As SoundPlayer
-        Dim Paint_Sound_TL_BR As SoundPlayer
-        Dim VehicleSound_TL_BR As SoundPlayer
+        Dim MalletHitSound_TL_BR As SoundPlayer
+        Dim ClackSound_TL_BR As SoundPlayer
+        Dim PusherDownSound As SoundPlayer
         Dim NewDomino_right_to_left As SoundPlayer
-        Dim Malllet_Sound_BR_TL As SoundPlayer
-        Dim Paint_Sound_BR_TL As SoundPlayer
-        Dim VehicleSound_BR_TL As SoundPlayer
+        Dim MalletHitSound_BR_TL As SoundPlayer
+        Dim ClackSound_BR_TL As SoundPlayer
+        Dim PusherUpSound As SoundPlayer
         Dim DominoPusherSound_right_to_left As SoundPlayer
         Dim ToySound_right_to_left As SoundPlayer
         Dim MalletSound_TL_BR As SoundPlayer
         Dim ToySound_BR_TL As SoundPlayer
-        Dim domino_top_left As Integer
-        Dim block As Bitmap
-        Dim block_left As Integer
-        Dim block_top As Integer
-        Dim column As Integer = 1
-        Dim line_width As Integer = 110
-        Dim block_top_offset As Integer = 150
-        Dim block_left_offset As Integer = 10
+        Dim floor_tile As Bitmap
+        Dim row_left As Integer
+        Dim row_top As Integer
+        Dim floor_offset As Integer = 150
 
         ' Sizes come from the form at the moment the activity starts. "/" divides as Double and
         ' the assignment to Integer rounds half to even. Example: Width 1024 gives (1024 - 360) /
-        ' 100 = 6.64, so 7 dominoes, and block_left = (1024 - 700) / 2 = 162. Height 768 gives
-        ' block_top = (768 - 30 - 150) / 3 = 196.
-        domino_length = (Me.Width - 360) / domino_speed
-        block_top = (Me.Height - 30 - block_top_offset) / 3
-        block_left = (Me.Width - (domino_speed * domino_length)) / 2
+        ' 100 = 6.64, so 7 dominoes, and row_left = (1024 - 700) / 2 = 162. Height 768 gives
+        ' row_top = (768 - 30 - 150) / 3 = 196.
+        domino_count = (Me.Width - 360) / domino_spacing
+        row_top = (Me.Height - 30 - floor_offset) / 3
+        row_left = (Me.Width - (domino_spacing * domino_count)) / 2
         ' ReDim makes indices 0..domino_length. Slot 0 is never used, because every loop runs from
         ' 1.
-        ReDim domino_top(domino_length)
-        ReDim domino_reverse_top(domino_length)
+        ReDim domino_top(domino_count)
+        ReDim domino_reverse_top(domino_count)
 
         'clear out pic boxes on panel for next toy activity
         clearPicBoxes()
@@ -162,14 +150,14 @@ Partial Public Class Form1
         'initialize local background version of soundplayer, bcs sharing
         'multiple sounds cause issues with DX
         DominoPusherSound = New System.Media.SoundPlayer
-        VehicleSound_TL_BR = New System.Media.SoundPlayer
+        PusherDownSound = New System.Media.SoundPlayer
         NewDomino_left_to_right = New System.Media.SoundPlayer
-        Malllet_Sound_TL_BR = New System.Media.SoundPlayer
-        Paint_Sound_TL_BR = New System.Media.SoundPlayer
-        VehicleSound_BR_TL = New System.Media.SoundPlayer
+        MalletHitSound_TL_BR = New System.Media.SoundPlayer
+        ClackSound_TL_BR = New System.Media.SoundPlayer
+        PusherUpSound = New System.Media.SoundPlayer
         NewDomino_right_to_left = New System.Media.SoundPlayer
-        Malllet_Sound_BR_TL = New System.Media.SoundPlayer
-        Paint_Sound_BR_TL = New System.Media.SoundPlayer
+        MalletHitSound_BR_TL = New System.Media.SoundPlayer
+        ClackSound_BR_TL = New System.Media.SoundPlayer
         DominoPusherSound_right_to_left = New System.Media.SoundPlayer
         ToySound_right_to_left = New System.Media.SoundPlayer
         ToySound = New System.Media.SoundPlayer
@@ -199,37 +187,36 @@ Partial Public Class Form1
         drawing.Clear(Color.Black)
 
 #Region " Draw Component Dominoes "
-        For loop_cntr = 1 To domino_length
-            init_JLSsprite(domino_top(loop_cntr), appPath & "domino_new", "1", block_left + (loop_cntr - 1) * domino_speed, block_top, 14, "jpg")
+        For loop_cntr = 1 To domino_count
+            init_JLSsprite(domino_top(loop_cntr), appPath & "domino_new", 1, row_left + (loop_cntr - 1) * domino_spacing, row_top, 14, "jpg")
         Next
-        For loop_cntr = 1 To domino_length
+        For loop_cntr = 1 To domino_count
             ' The second row sits 230 px below the first and is toggled in the opposite direction.
-            init_JLSsprite(domino_reverse_top(loop_cntr), appPath & "domino_new_reverse", "1", block_left + (loop_cntr - 1) * domino_speed, block_top + 230, 14, "jpg")
+            init_JLSsprite(domino_reverse_top(loop_cntr), appPath & "domino_new_reverse", 1, row_left + (loop_cntr - 1) * domino_spacing, row_top + 230, 14, "jpg")
         Next
-        ' domino_width is the left edge of the last domino, and domino_left is the right end of
+        ' last_domino_left is the left edge of the last domino, and row_right is the right end of
         ' the row. Example: 162 + 7 * 100 = 862.
-        domino_width = block_left + (domino_length * domino_speed) - domino_speed
-        domino_left = domino_width + domino_speed
+        last_domino_left = row_left + (domino_count * domino_spacing) - domino_spacing
+        row_right = last_domino_left + domino_spacing
 
-        domino_top_left = domino_left
 
-        block = System.Drawing.Bitmap.FromFile(appPath & "aobj_blue_floor_1_by_30.jpg")
-        block.SetResolution(96, 96)
+        floor_tile = System.Drawing.Bitmap.FromFile(appPath & "aobj_blue_floor_1_by_30.jpg")
+        floor_tile.SetResolution(96, 96)
 
-        ' Draws the floor image once at every x from block_left to domino_left inclusive, under
-        ' both rows. That is domino_length * 100 + 1 draws per row.
-        For loop_cntr = block_left To domino_left
-            drawing.DrawImage(block, loop_cntr, block_top + block_top_offset + 1)
-            drawing.DrawImage(block, loop_cntr, block_top + block_top_offset + 230 + 1)
+        ' Draws the floor image once at every x from row_left to row_right inclusive, under
+        ' both rows. That is domino_count * 100 + 1 draws per row.
+        For loop_cntr = row_left To row_right
+            drawing.DrawImage(floor_tile, loop_cntr, row_top + floor_offset + 1)
+            drawing.DrawImage(floor_tile, loop_cntr, row_top + floor_offset + 230 + 1)
         Next
-        block.Dispose()
+        floor_tile.Dispose()
 
 #End Region
 
         ' The mallet starts at the right end of the top row, and the pusher starts 303 px to the
         ' left of the row.
-        init_JLSsprite(domino_pusher_top, appPath & "mallet_right_small", "1", domino_left, block_top + 15, 15, "jpg")
-        init_JLSgraphic(domino_pusher, appPath & "domino_pusher.jpg", block_left - 303, block_top, "", "")
+        init_JLSsprite(domino_mallet, appPath & "mallet_right_small", 1, row_right, row_top + 15, 15, "jpg")
+        init_JLSgraphic(domino_pusher, appPath & "domino_pusher.jpg", row_left - 303, row_top, "", "")
 
         ' 3 x 2 loop, but on press_ctr = 3 the first accepted press leaves the inner loop and the
         ' outer loop ends. The result is 5 prompts and 4 animations.
@@ -260,13 +247,13 @@ Partial Public Class Form1
                     DominoPusherSound.Load()
                     DominoPusherSound.PlayLooping()
                     move_JLSgraphic_Until(domino_pusher, "LEFT", -230, setKillCycles)
-                    move_JLSgraphic_Until(domino_pusher, "RIGHT", block_left - domino_pusher.Width, setKillCycles)
+                    move_JLSgraphic_Until(domino_pusher, "RIGHT", row_left - domino_pusher.Width, setKillCycles)
                     DominoPusherSound.Stop()
                     NewDomino_left_to_right.SoundLocation = appPath & "domino_first_hit.wav"
                     NewDomino_left_to_right.Load()
                     NewDomino_left_to_right.Play()
                     'bring down domino from top left to bottom right
-                    For loop_cntr = 1 To domino_length
+                    For loop_cntr = 1 To domino_count
                         animate_JLSsprite(domino_top(loop_cntr), "FORWARD", domino_top(loop_cntr).numFrames - 1, setKillCycles * 3, False, 0)
                         ToySound.SoundLocation = appPath & "domino_clack.wav"
                         ToySound.Load()
@@ -276,25 +263,25 @@ Partial Public Class Form1
                     MalletSound.SoundLocation = appPath & "cars_mallet_moving.wav"
                     MalletSound.Load()
                     MalletSound.PlayLooping()
-                    animate_JLSsprite(domino_pusher_top, "FORWARD", domino_pusher_top.numFrames - 1, setKillCycles * 5, False, 0)
+                    animate_JLSsprite(domino_mallet, "FORWARD", domino_mallet.numFrames - 1, setKillCycles * 5, False, 0)
                     MalletSound.Stop()
-                    Malllet_Sound_TL_BR.SoundLocation = appPath & "domino_first_hit.wav"
-                    Malllet_Sound_TL_BR.Load()
-                    Malllet_Sound_TL_BR.Play()
+                    MalletHitSound_TL_BR.SoundLocation = appPath & "domino_first_hit.wav"
+                    MalletHitSound_TL_BR.Load()
+                    MalletHitSound_TL_BR.Play()
                     'reversing
-                    Paint_Sound_TL_BR.SoundLocation = appPath & "domino_clack.wav"
-                    Paint_Sound_TL_BR.Load()
+                    ClackSound_TL_BR.SoundLocation = appPath & "domino_clack.wav"
+                    ClackSound_TL_BR.Load()
                     'kill animation loop and replay from last frame to first frame
-                    For loop_cntr = domino_length To 1 Step -1
+                    For loop_cntr = domino_count To 1 Step -1
                         animate_JLSsprite(domino_reverse_top(loop_cntr), "FORWARD", domino_reverse_top(loop_cntr).numFrames - 1, setKillCycles * 3, False, 0)
-                        Paint_Sound_TL_BR.Play()
+                        ClackSound_TL_BR.Play()
                     Next
                     Timer_Frame.Stop()
-                    VehicleSound_TL_BR.SoundLocation = appPath & "cars_mallet_moving.wav"
-                    VehicleSound_TL_BR.Load()
-                    VehicleSound_TL_BR.PlayLooping()
+                    PusherDownSound.SoundLocation = appPath & "cars_mallet_moving.wav"
+                    PusherDownSound.Load()
+                    PusherDownSound.PlayLooping()
                     move_JLSgraphic_Amount(domino_pusher, 0, 1, 250, setKillCycles, 0)
-                    VehicleSound_TL_BR.Stop()
+                    PusherDownSound.Stop()
 
                 End If 'press_step=1
 
@@ -305,47 +292,47 @@ Partial Public Class Form1
                     DominoPusherSound_right_to_left.Load()
                     DominoPusherSound_right_to_left.PlayLooping()
                     move_JLSgraphic_Until(domino_pusher, "LEFT", -230, setKillCycles)
-                    move_JLSgraphic_Until(domino_pusher, "RIGHT", block_left - domino_pusher.Width, setKillCycles)
+                    move_JLSgraphic_Until(domino_pusher, "RIGHT", row_left - domino_pusher.Width, setKillCycles)
                     DominoPusherSound_right_to_left.Stop()
                     'do restart at bottom right
                     Timer_Frame.Stop()
                     ToySound_right_to_left.SoundLocation = appPath & "domino_pusher_sound.wav"
                     ToySound_right_to_left.Load()
                     ToySound_right_to_left.PlayLooping()
-                    move_JLSgraphic_Until(domino_pusher, "RIGHT", block_left - domino_pusher.Width, setKillCycles)
+                    move_JLSgraphic_Until(domino_pusher, "RIGHT", row_left - domino_pusher.Width, setKillCycles)
                     ToySound_right_to_left.Stop()
                     NewDomino_right_to_left.SoundLocation = appPath & "domino_first_hit.wav"
                     NewDomino_right_to_left.Load()
                     NewDomino_right_to_left.Play()
-                    Paint_Sound_BR_TL.SoundLocation = appPath & "domino_clack.wav"
-                    Paint_Sound_BR_TL.Load()
+                    ClackSound_BR_TL.SoundLocation = appPath & "domino_clack.wav"
+                    ClackSound_BR_TL.Load()
                     'kill animation loop and replay from last frame to first frame
-                    For loop_cntr = 1 To domino_length
+                    For loop_cntr = 1 To domino_count
                         animate_JLSsprite(domino_reverse_top(loop_cntr), "REVERSE", domino_reverse_top(loop_cntr).numFrames - 1, setKillCycles * 3, False, 0)
-                        Paint_Sound_BR_TL.Play()
+                        ClackSound_BR_TL.Play()
                     Next
                     Timer_Frame.Stop()
                     MalletSound_TL_BR.SoundLocation = appPath & "cars_mallet_moving.wav"
                     MalletSound_TL_BR.Load()
                     MalletSound_TL_BR.PlayLooping()
-                    animate_JLSsprite(domino_pusher_top, "REVERSE", domino_pusher_top.numFrames - 1, setKillCycles * 5, False, 0)
+                    animate_JLSsprite(domino_mallet, "REVERSE", domino_mallet.numFrames - 1, setKillCycles * 5, False, 0)
                     MalletSound_TL_BR.Stop()
-                    Malllet_Sound_BR_TL.SoundLocation = appPath & "domino_first_hit.wav"
-                    Malllet_Sound_BR_TL.Load()
-                    Malllet_Sound_BR_TL.Play()
+                    MalletHitSound_BR_TL.SoundLocation = appPath & "domino_first_hit.wav"
+                    MalletHitSound_BR_TL.Load()
+                    MalletHitSound_BR_TL.Play()
                     'bring down domino from bottom right to top left
                     ToySound_BR_TL.SoundLocation = appPath & "domino_clack.wav"
                     ToySound_BR_TL.Load()
-                    For loop_cntr = domino_length To 1 Step -1
+                    For loop_cntr = domino_count To 1 Step -1
                         animate_JLSsprite(domino_top(loop_cntr), "REVERSE", domino_top(loop_cntr).numFrames - 1, setKillCycles * 3, False, 0)
                         ToySound_BR_TL.Play()
                     Next
                     Timer_Frame.Stop()
-                    VehicleSound_BR_TL.SoundLocation = appPath & "cars_mallet_moving.wav"
-                    VehicleSound_BR_TL.Load()
-                    VehicleSound_BR_TL.PlayLooping()
+                    PusherUpSound.SoundLocation = appPath & "cars_mallet_moving.wav"
+                    PusherUpSound.Load()
+                    PusherUpSound.PlayLooping()
                     move_JLSgraphic_Amount(domino_pusher, 0, -1, 250, setKillCycles, 0)
-                    VehicleSound_BR_TL.Stop()
+                    PusherUpSound.Stop()
                 End If 'press_step=2
 
                 If setBackgroundMusic = 1 Then
@@ -389,20 +376,20 @@ Activity_Done:
         MalletSound = Nothing
         NewDomino_left_to_right.Dispose()
         NewDomino_left_to_right = Nothing
-        Malllet_Sound_TL_BR.Dispose()
-        Malllet_Sound_TL_BR = Nothing
-        Paint_Sound_TL_BR.Dispose()
-        Paint_Sound_TL_BR = Nothing
-        VehicleSound_TL_BR.Dispose()
-        VehicleSound_TL_BR = Nothing
+        MalletHitSound_TL_BR.Dispose()
+        MalletHitSound_TL_BR = Nothing
+        ClackSound_TL_BR.Dispose()
+        ClackSound_TL_BR = Nothing
+        PusherDownSound.Dispose()
+        PusherDownSound = Nothing
         NewDomino_right_to_left.Dispose()
         NewDomino_right_to_left = Nothing
-        Malllet_Sound_BR_TL.Dispose()
-        Malllet_Sound_BR_TL = Nothing
-        Paint_Sound_BR_TL.Dispose()
-        Paint_Sound_BR_TL = Nothing
-        VehicleSound_BR_TL.Dispose()
-        VehicleSound_BR_TL = Nothing
+        MalletHitSound_BR_TL.Dispose()
+        MalletHitSound_BR_TL = Nothing
+        ClackSound_BR_TL.Dispose()
+        ClackSound_BR_TL = Nothing
+        PusherUpSound.Dispose()
+        PusherUpSound = Nothing
         DominoPusherSound_right_to_left.Dispose()
         DominoPusherSound_right_to_left = Nothing
         ToySound_right_to_left.Dispose()
@@ -421,7 +408,7 @@ Activity_Done:
     ''' </summary>
     Sub Bulldozer()
         Dim bulldozer As JLSgraphic
-        ' Index 0 is unused. trash_cans and trash_cans_string are parallel and indexed by
+        ' Index 0 is unused. trash_cans and trash_sounds are parallel and indexed by
         ' press_ctr 1..3.
         Dim trash_cans(3) As JLSgraphic
         Dim grass_left As Integer
@@ -429,11 +416,11 @@ Activity_Done:
         Dim drawing As System.Drawing.Graphics
         Dim press_ctr As Integer
         Dim background As Audio
-        Dim bulldozerSound_moving As SoundPlayer
-        Dim ToySound_drop_can_waste As SoundPlayer
-        Dim ToySound_drop_can_recycled As SoundPlayer
+        Dim dropSound_grass As SoundPlayer
+        Dim bulldozerSound_pushing As SoundPlayer
+        Dim dropSound_bin As SoundPlayer
         Dim bulldozerSound_back_moving As SoundPlayer
-        Dim trash_cans_string(3) As String
+        Dim trash_sounds(3) As String
 
 
         'formerly setup for bulldozer
@@ -463,9 +450,9 @@ Activity_Done:
 
         drawing.FillRectangle(Brushes.Cornsilk, 1, grass_top, grass_left, 10)
 
-        bulldozerSound_moving = New System.Media.SoundPlayer
-        ToySound_drop_can_waste = New System.Media.SoundPlayer
-        ToySound_drop_can_recycled = New System.Media.SoundPlayer
+        dropSound_grass = New System.Media.SoundPlayer
+        bulldozerSound_pushing = New System.Media.SoundPlayer
+        dropSound_bin = New System.Media.SoundPlayer
         bulldozerSound_back_moving = New System.Media.SoundPlayer
 
         If setBackgroundMusic = 1 Then
@@ -489,11 +476,11 @@ Activity_Done:
         pressed_esc = False
 
         init_JLSgraphic(trash_cans(1), appPath & "bulldozer_garbage_bag.jpg", 400, -200, appPath & "bulldozer_garbage_bag_falling.jpg", "")
-        trash_cans_string(1) = appPath & "bulldozer_bag_drop.wav"
+        trash_sounds(1) = appPath & "bulldozer_bag_drop.wav"
         init_JLSgraphic(trash_cans(2), appPath & "bulldozer_bottles.jpg", 400, -300, appPath & "bulldozer_bottles_falling.jpg", "")
-        trash_cans_string(2) = appPath & "bulldozer_glass_drop.wav"
+        trash_sounds(2) = appPath & "bulldozer_glass_drop.wav"
         init_JLSgraphic(trash_cans(3), appPath & "bulldozer_cans.jpg", 400, -300, appPath & "bulldozer_cans_falling.jpg", "")
-        trash_cans_string(3) = appPath & "bulldozer_cans_drop.wav"
+        trash_sounds(3) = appPath & "bulldozer_cans_drop.wav"
 
 
         For press_ctr = 1 To 4
@@ -503,11 +490,11 @@ Activity_Done:
                 If setBackgroundMusic = 1 Then
                     background.Pause()
                 End If
-                bulldozerSound_moving.SoundLocation = appPath & "bulldozer_first_drop.wav"
-                bulldozerSound_moving.Load()
-                bulldozerSound_moving.Play()
+                dropSound_grass.SoundLocation = appPath & "bulldozer_first_drop.wav"
+                dropSound_grass.Load()
+                dropSound_grass.Play()
                 move_JLSgraphic_Until(trash_cans(press_ctr), "DOWN", grass_top - trash_cans(press_ctr).Height, setKillCycles)
-                bulldozerSound_moving.Stop()
+                dropSound_grass.Stop()
                 If setBackgroundMusic = 1 Then
                     background.Play()
                 End If
@@ -534,30 +521,30 @@ Activity_Done:
                 background.Pause()
             End If
 
-            ToySound_drop_can_waste.SoundLocation = appPath & "bulldozer_moving.wav"
-            ToySound_drop_can_waste.Load()
-            ToySound_drop_can_waste.PlayLooping()
+            bulldozerSound_pushing.SoundLocation = appPath & "bulldozer_moving.wav"
+            bulldozerSound_pushing.Load()
+            bulldozerSound_pushing.PlayLooping()
             ' Drives until the bulldozer's right edge meets the item, then pushes both together to
             ' grass_left.
             move_JLSgraphic_Until(bulldozer, "RIGHT", trash_cans(press_ctr).X - bulldozer.Width, setKillCycles)
             move_together_JLSgraphic_Until(bulldozer, trash_cans(press_ctr), "RIGHT", grass_left, setKillCycles)
-            ToySound_drop_can_waste.Stop()
+            bulldozerSound_pushing.Stop()
 
             toggle_file_JLSgraphic(trash_cans(press_ctr))
 
-            ToySound_drop_can_recycled.SoundLocation = appPath & "bulldozer_second_drop.wav"
-            ToySound_drop_can_recycled.Load()
-            ToySound_drop_can_recycled.Play()
+            dropSound_bin.SoundLocation = appPath & "bulldozer_second_drop.wav"
+            dropSound_bin.Load()
+            dropSound_bin.Play()
             ' Falls into the bin with half the kill cycles used for other moves.
             move_JLSgraphic_Until(trash_cans(press_ctr), "DOWN", pb3.Top, setKillCycles / 2)
-            ToySound_drop_can_recycled.Stop()
+            dropSound_bin.Stop()
 
             ' The flag is set before the handler is attached and Play is called, so an Ending that
             ' fires quickly cannot be overwritten. The wait does not check for Esc, so the drop
             ' sound always finishes.
             DXLocalSound_is_playing = True
             Dim SoundAudio As Audio
-            SoundAudio = Audio.FromFile(trash_cans_string(press_ctr))
+            SoundAudio = Audio.FromFile(trash_sounds(press_ctr))
             AddHandler SoundAudio.Ending, AddressOf DXLocalSoundEnds
             SoundAudio.Play()
             While DXLocalSound_is_playing
@@ -601,12 +588,12 @@ Activity_Done:
 
         drawing.Clear(Color.Black)
         drawing.Dispose()
-        bulldozerSound_moving.Dispose()
-        bulldozerSound_moving = Nothing
-        ToySound_drop_can_waste.Dispose()
-        ToySound_drop_can_waste = Nothing
-        ToySound_drop_can_recycled.Dispose()
-        ToySound_drop_can_recycled = Nothing
+        dropSound_grass.Dispose()
+        dropSound_grass = Nothing
+        bulldozerSound_pushing.Dispose()
+        bulldozerSound_pushing = Nothing
+        dropSound_bin.Dispose()
+        dropSound_bin = Nothing
         bulldozerSound_back_moving.Dispose()
         bulldozerSound_back_moving = Nothing
         activityStatus = "Finished the activity"
