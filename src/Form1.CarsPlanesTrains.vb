@@ -77,7 +77,7 @@ Partial Public Class Form1
 
         init_JLSgraphic(g_bl_car_right, appPath & "cars_red_car_small_right.jpg", 1, 100, "", "")
 
-        init_JLSsprite(s_bl_mallet_right, appPath & "mallet_right_small", CInt("1"), Me.Width - 175, g_bl_car_right.Y + 50, 15, "jpg")
+        init_JLSsprite(s_bl_mallet_right, appPath & "mallet_right_small", 1, Me.Width - 175, g_bl_car_right.Y + 50, 15, "jpg")
 
         'draw the road
 
@@ -103,7 +103,7 @@ Partial Public Class Form1
 
         init_JLSgraphic(g_gn_car_left, appPath & "cars_red_car_small_left.jpg", s_bl_mallet_right.X - g_bl_car_right.Width - 1, s_bl_mallet_right.Y + s_bl_mallet_right.Height - 90, "", "")
 
-        init_JLSsprite(s_gn_mallet_left, appPath & "mallet_left_small", CInt("1"), 1, g_gn_car_left.Y + 50, 15, "jpg")
+        init_JLSsprite(s_gn_mallet_left, appPath & "mallet_left_small", 1, 1, g_gn_car_left.Y + 50, 15, "jpg")
 
 
         g = System.Drawing.Bitmap.FromFile(appPath & "aobj_blue_floor_1_by_30.jpg")
@@ -354,33 +354,33 @@ end_loop:
         '
         Dim DX_Background_Music As Audio
 
-        Dim xx(3) As Integer
-        Dim yy(3) As Integer
-        Dim ss(3) As Integer
-        Dim g2(3) As JLSgraphic
+        Dim left_runway_y(3) As Integer
+        Dim right_runway_y(3) As Integer
+        Dim runway_order(3) As Integer
+        Dim left_runways(3) As JLSgraphic
 
-        Dim b_g(3) As JLSgraphic  'Right side
-        Dim y_g(3) As JLSgraphic 'Start side
+        Dim right_runways(3) As JLSgraphic  'Right side
+        Dim plane(3) As JLSgraphic 'Start side
 
         Dim switchNumber As Integer
 
 
         Dim g1 As System.Drawing.Graphics
-        Dim sound51 As System.Media.SoundPlayer
-        Dim sound52 As System.Media.SoundPlayer
-        Dim gap As Integer
+        Dim flyingSound As System.Media.SoundPlayer
+        Dim landingSound As System.Media.SoundPlayer
+        Dim runway As Integer
 
         clearPicBoxes()
 
-        ' The xx values are used as the Y positions of the left-hand runways and yy as those of
-        ' the right-hand ones. X is fixed at 1 on the left and Me.Width - 250 on the right.
-        xx(1) = 100
-        xx(2) = 250
-        xx(3) = 400
+        ' left_runway_y and right_runway_y hold the Y positions of the left-hand and right-hand
+        ' runways. X is fixed at 1 on the left and Me.Width - 250 on the right.
+        left_runway_y(1) = 100
+        left_runway_y(2) = 250
+        left_runway_y(3) = 400
 
-        yy(1) = 150
-        yy(2) = 350
-        yy(3) = 550
+        right_runway_y(1) = 150
+        right_runway_y(2) = 350
+        right_runway_y(3) = 550
 
         Sound.Stop()
         g1 = Me.CreateGraphics
@@ -388,31 +388,32 @@ end_loop:
         '
         'Initialize three runway strips:
         '
-        For gap = 1 To 3
-            init_JLSgraphic(g2(gap), appPath & "plane_runway.jpg", 1, xx(gap), "", "")
-            init_JLSgraphic(b_g(gap), appPath & "plane_runway.jpg", Me.Width - 250, yy(gap), "", "")
+        For runway = 1 To 3
+            init_JLSgraphic(left_runways(runway), appPath & "plane_runway.jpg", 1, left_runway_y(runway), "", "")
+            init_JLSgraphic(right_runways(runway), appPath & "plane_runway.jpg", Me.Width - 250, right_runway_y(runway), "", "")
         Next
         '
         'Initialize three planes
         '
-        init_JLSgraphic(y_g(1), appPath & "plane_yellow.jpg", 1, g2(1).Y + g2(1).Height - 107 - 10, "", "")
-        init_JLSgraphic(y_g(2), appPath & "plane_blue.jpg", 1, g2(2).Y + g2(2).Height - 107 - 10, "", "")
-        init_JLSgraphic(y_g(3), appPath & "plane_purple.jpg", 1, g2(3).Y + g2(3).Height - 107 - 10, "", "")
+        init_JLSgraphic(plane(1), appPath & "plane_yellow.jpg", 1, left_runways(1).Y + left_runways(1).Height - 107 - 10, "", "")
+        init_JLSgraphic(plane(2), appPath & "plane_blue.jpg", 1, left_runways(2).Y + left_runways(2).Height - 107 - 10, "", "")
+        init_JLSgraphic(plane(3), appPath & "plane_purple.jpg", 1, left_runways(3).Y + left_runways(3).Height - 107 - 10, "", "")
         '
         Randomize() 'Randomize generator; use timer value
-        ' ss starts as 1, 2, 3 before being reordered below.
-        For gap = 1 To 3
-            ss(gap) = gap
+        ' runway_order starts as 1, 2, 3 before being reordered below.
+        For runway = 1 To 3
+            runway_order(runway) = runway
         Next
         '
         '
         Randomize() 'Randomize generator; use timer value
 
         ' rand is always 1 to 3 because Rnd returns at least 0 and less than 1; for example Rnd
-        ' 0.7 gives Int(3.1) = 3. ss then picks which right-hand runway each plane flies toward.
-        For gap = 1 To 3
+        ' 0.7 gives Int(3.1) = 3. runway_order then picks which right-hand runway each plane flies
+        ' toward.
+        For runway = 1 To 3
             Dim rand As Integer = Int((3 * Rnd()) + 1)
-            switchIntegers(ss(gap), ss(rand))
+            switchIntegers(runway_order(runway), runway_order(rand))
         Next
 
 
@@ -426,8 +427,8 @@ end_loop:
         initPressesInfo(4)
         up_pressed = True
         pressed_esc = False
-        sound51 = New System.Media.SoundPlayer
-        sound52 = New System.Media.SoundPlayer
+        flyingSound = New System.Media.SoundPlayer
+        landingSound = New System.Media.SoundPlayer
 
         If setBackgroundMusic = 1 Then
             musicNum = musicNum + 1
@@ -474,23 +475,23 @@ end_loop:
             '
             playSyncSoundDX(appPath & "plane_starting_engine.wav")
             '
-            sound51.SoundLocation = appPath & "plane_flying.wav"
-            sound51.Load()
-            sound51.PlayLooping()
+            flyingSound.SoundLocation = appPath & "plane_flying.wav"
+            flyingSound.Load()
+            flyingSound.PlayLooping()
 
-            move_JLSgraphic_Until(y_g(switchNumber), "RIGHT", g2(switchNumber).X + g2(switchNumber).Width - y_g(switchNumber).Width, setKillCycles)
-            move_JLSgraphic_Amount(y_g(switchNumber), 1, -1 / 2, 60, setKillCycles, 0)
-            move_JLSgraphic_Until(y_g(switchNumber), "RIGHT", Me.Width / 2, setKillCycles)
-            move_to_JLSgraphic(y_g(switchNumber), b_g(ss(switchNumber)), "LEFT", setKillCycles, 0, 0)
-            sound51.Stop()
-            sound52.SoundLocation = appPath & "plane_landing.wav"
-            sound52.Load()
-            sound52.PlayLooping()
+            move_JLSgraphic_Until(plane(switchNumber), "RIGHT", left_runways(switchNumber).X + left_runways(switchNumber).Width - plane(switchNumber).Width, setKillCycles)
+            move_JLSgraphic_Amount(plane(switchNumber), 1, -1 / 2, 60, setKillCycles, 0)
+            move_JLSgraphic_Until(plane(switchNumber), "RIGHT", Me.Width / 2, setKillCycles)
+            move_to_JLSgraphic(plane(switchNumber), right_runways(runway_order(switchNumber)), "LEFT", setKillCycles, 0, 0)
+            flyingSound.Stop()
+            landingSound.SoundLocation = appPath & "plane_landing.wav"
+            landingSound.Load()
+            landingSound.PlayLooping()
 
             ' All right-hand runways share X = Me.Width - 250, so this stop point is the same
             ' whichever runway the plane was sent to.
-            move_JLSgraphic_Until(y_g(switchNumber), "RIGHT", b_g(switchNumber).X + 30, setKillCycles)
-            sound52.Stop()
+            move_JLSgraphic_Until(plane(switchNumber), "RIGHT", right_runways(switchNumber).X + 30, setKillCycles)
+            landingSound.Stop()
             '  End of cycle, backtrack to the switch prompt:
             If setBackgroundMusic = 1 Then
                 DX_Background_Music.Play()
@@ -522,10 +523,10 @@ end_loop:
 
         g1.Clear(System.Drawing.Color.Black)
         g1.Dispose()
-        sound51.Dispose()
-        sound51 = Nothing
-        sound52.Dispose()
-        sound52 = Nothing
+        flyingSound.Dispose()
+        flyingSound = Nothing
+        landingSound.Dispose()
+        landingSound = Nothing
 
         activityStatus = "Finished the activity"
 
@@ -540,14 +541,14 @@ end_loop:
         'Train module, with a train moving along the tracks, past a flag,
         'a railroad crossing and a tunnel
         '
-        Dim g_blue_train_left, g_switch_flag, g_blue_railroad_crossing As JLSgraphic
+        Dim g_train, g_switch_flag, g_blue_railroad_crossing As JLSgraphic
         Dim g1 As System.Drawing.Graphics
         Dim train_y As Integer
         Dim flag_y As Integer
         Dim crossing_y As Integer
         Dim switchNumber As Integer
         Dim g As System.Drawing.Bitmap
-        Dim sound1, whistle1, sound2, whistle2, sound4 As System.Media.SoundPlayer
+        Dim sound1, signsDownSound1, sound2, signsDownSound2, sound4 As System.Media.SoundPlayer
         Dim DX_Background_Music As Audio
         Dim playLocal As Audio
 
@@ -563,7 +564,7 @@ end_loop:
         g1 = Me.CreateGraphics
         g1.Clear(System.Drawing.Color.Black)
 
-        init_JLSgraphic(g_blue_train_left, appPath & "train_locamotive_right.jpg", 1, train_y - 121, "", "")
+        init_JLSgraphic(g_train, appPath & "train_locamotive_right.jpg", 1, train_y - 121, "", "")
         '
         init_JLSgraphic(g_switch_flag, appPath & "train_flag.jpg", (Me.Width - 100) / 2, flag_y - 108, "", "")
         '
@@ -599,9 +600,9 @@ end_loop:
         pressed_esc = False
 
         sound1 = New System.Media.SoundPlayer
-        whistle1 = New System.Media.SoundPlayer
+        signsDownSound1 = New System.Media.SoundPlayer
         sound2 = New System.Media.SoundPlayer
-        whistle2 = New System.Media.SoundPlayer
+        signsDownSound2 = New System.Media.SoundPlayer
         sound4 = New System.Media.SoundPlayer
 
         If setBackgroundMusic = 1 Then
@@ -662,11 +663,11 @@ end_loop:
                 sound1.SoundLocation = appPath & "train_moving.wav"
                 sound1.Load()
                 sound1.PlayLooping()
-                move_JLSgraphic_Until(g_blue_train_left, "RIGHT", Me.Width, setKillCycles)
+                move_JLSgraphic_Until(g_train, "RIGHT", Me.Width, setKillCycles)
                 ' After leaving the right edge of the top row, the train is re-created just
                 ' off-screen at the right of the flag row, now facing left.
-                init_JLSgraphic(g_blue_train_left, appPath & "train_locamotive_left.jpg", Me.Width, flag_y - 121, "", "")
-                move_JLSgraphic_Until(g_blue_train_left, "LEFT", g_switch_flag.X + g_switch_flag.Width + 10, setKillCycles)
+                init_JLSgraphic(g_train, appPath & "train_locamotive_left.jpg", Me.Width, flag_y - 121, "", "")
+                move_JLSgraphic_Until(g_train, "LEFT", g_switch_flag.X + g_switch_flag.Width + 10, setKillCycles)
                 sound1.Stop()
                 DXLocalSound_is_playing = True
                 playLocal = Audio.FromFile(appPath & "train_whistle_1.wav")
@@ -684,12 +685,12 @@ end_loop:
 
             If (switchNumber = 2) Then
 
-                whistle1.SoundLocation = appPath & "train_signs_down.wav"
-                whistle1.Load()
+                signsDownSound1.SoundLocation = appPath & "train_signs_down.wav"
+                signsDownSound1.Load()
                 ' The sound runs during the flag swing and is cut off when the swing ends.
-                whistle1.Play()
+                signsDownSound1.Play()
                 swing_JLSgraphic(g_switch_flag, "DOWN", setKillCycles * 3)
-                whistle1.Stop()
+                signsDownSound1.Stop()
                 DXLocalSound_is_playing = True
                 playLocal = Audio.FromFile(appPath & "train_whistle.wav")
                 AddHandler playLocal.Ending, AddressOf DXLocalSoundEnds
@@ -704,11 +705,11 @@ end_loop:
                 sound2.SoundLocation = appPath & "train_moving.wav"
                 sound2.Load()
                 sound2.PlayLooping()
-                move_JLSgraphic_Until(g_blue_train_left, "LEFT", 1 - g_blue_train_left.Width, setKillCycles)
+                move_JLSgraphic_Until(g_train, "LEFT", 1 - g_train.Width, setKillCycles)
                 ' The same wrap in the other direction: off the left edge, then re-created just
                 ' off-screen left on the crossing row, facing right.
-                init_JLSgraphic(g_blue_train_left, appPath & "train_locamotive_right.jpg", 1 - g_blue_train_left.Width, crossing_y - 121, "", "")
-                move_JLSgraphic_Until(g_blue_train_left, "RIGHT", g_blue_railroad_crossing.X - g_blue_train_left.Width - 10, setKillCycles)
+                init_JLSgraphic(g_train, appPath & "train_locamotive_right.jpg", 1 - g_train.Width, crossing_y - 121, "", "")
+                move_JLSgraphic_Until(g_train, "RIGHT", g_blue_railroad_crossing.X - g_train.Width - 10, setKillCycles)
                 sound2.Stop()
                 DXLocalSound_is_playing = True
                 playLocal = Audio.FromFile(appPath & "train_whistle_3.wav")
@@ -725,11 +726,11 @@ end_loop:
             End If
 
             If (switchNumber = 3) Then
-                whistle2.SoundLocation = appPath & "train_signs_down.wav"
-                whistle2.Load()
-                whistle2.Play()
+                signsDownSound2.SoundLocation = appPath & "train_signs_down.wav"
+                signsDownSound2.Load()
+                signsDownSound2.Play()
                 swing_JLSgraphic(g_blue_railroad_crossing, "DOWN", setKillCycles * 3)
-                whistle2.Stop()
+                signsDownSound2.Stop()
                 DXLocalSound_is_playing = True
                 playLocal = Audio.FromFile(appPath & "train_whistle.wav")
 
@@ -745,7 +746,7 @@ end_loop:
                 sound4.SoundLocation = appPath & "train_moving.wav"
                 sound4.Load()
                 sound4.PlayLooping()
-                move_JLSgraphic_Until(g_blue_train_left, "RIGHT", Me.Width, setKillCycles)
+                move_JLSgraphic_Until(g_train, "RIGHT", Me.Width, setKillCycles)
                 sound4.Stop()
                 DXLocalSound_is_playing = True
                 playLocal = Audio.FromFile(appPath & "train_whistle_2.wav")
@@ -792,12 +793,12 @@ end_loop:
         g.Dispose()
         sound1.Dispose()
         sound1 = Nothing
-        whistle1.Dispose()
-        whistle1 = Nothing
+        signsDownSound1.Dispose()
+        signsDownSound1 = Nothing
         sound2.Dispose()
         sound2 = Nothing
-        whistle2.Dispose()
-        whistle2 = Nothing
+        signsDownSound2.Dispose()
+        signsDownSound2 = Nothing
         sound4.Dispose()
         sound4 = Nothing
 
