@@ -12,7 +12,7 @@ Partial Public Class Form1
 
         Dim j As Integer
 
-        Dim increment As Integer = 200               'Marble Start Offset
+        Dim top_row As Integer = 200                 ' Top Marbles Start
         ' A 768-pixel form puts the bottom row at y 568.
         Dim bottom_row As Integer = Me.Height - 200  ' Bottom Marbles Start
 
@@ -64,21 +64,21 @@ Partial Public Class Form1
         g.Clear(Color.Black)
 
         Dim left_mallet_1_sprite As JLSsprite
-        ' Top mallet at y 0 (increment - 200); the bottom one sits 200 pixels above the bottom
+        ' Top mallet at y 0 (top_row - 200); the bottom one sits 200 pixels above the bottom
         ' row.
-        init_JLSsprite(left_mallet_1_sprite, appPath & "mallet_left_small", "15", 1, increment - 200, 15, "jpg")
+        init_JLSsprite(left_mallet_1_sprite, appPath & "mallet_left_small", 15, 1, top_row - 200, 15, "jpg")
         Dim left_mallet_2_sprite As JLSsprite
-        init_JLSsprite(left_mallet_2_sprite, appPath & "mallet_left_small", "15", 1, bottom_row - 200, 15, "jpg")
+        init_JLSsprite(left_mallet_2_sprite, appPath & "mallet_left_small", 15, 1, bottom_row - 200, 15, "jpg")
 
-        init_JLSgraphic(balls(1), appPath & "marble_ball_green.png", left_mallet_1_sprite.Width + 1, increment, "", "")
-        init_JLSgraphic(balls(2), appPath & "marble_ball_blue.png", balls(1).X + 200, increment, "", "")
-        init_JLSgraphic(balls(3), appPath & "marble_ball_purple.png", balls(2).X + 200, increment, "", "")
+        init_JLSgraphic(balls(1), appPath & "marble_ball_green.png", left_mallet_1_sprite.Width + 1, top_row, "", "")
+        init_JLSgraphic(balls(2), appPath & "marble_ball_blue.png", balls(1).X + 200, top_row, "", "")
+        init_JLSgraphic(balls(3), appPath & "marble_ball_purple.png", balls(2).X + 200, top_row, "", "")
         ' balls(5) is placed before balls(4) because balls(4).X is measured from it. bumpers(2).Y
         ' below is measured from balls(4).Y, so these lines must keep this order.
         init_JLSgraphic(balls(5), appPath & "marble_ball_blue.png", left_mallet_2_sprite.Width + 200, bottom_row, "", "")
         init_JLSgraphic(balls(4), appPath & "marble_ball_red.png", balls(5).X + 300, bottom_row, "", "")
 
-        init_JLSgraphic(bumpers(1), appPath & "marble_bumpers_backslash.png", Me.Width - 200, increment - 70, "", "")
+        init_JLSgraphic(bumpers(1), appPath & "marble_bumpers_backslash.png", Me.Width - 200, top_row - 70, "", "")
         init_JLSgraphic(bumpers(2), appPath & "marble_bumpers_slash.png", Me.Width - 200, balls(4).Y - 24, "", "")
 
 
@@ -286,7 +286,7 @@ Partial Public Class Form1
         pb3.BringToFront()
         pb3.Visible = True
 
-        Dim thick_pen As Object = New Pen(Color.FromArgb(255, 0, 0, 0), 10)
+        Dim thick_pen As Pen = New Pen(Color.FromArgb(255, 0, 0, 0), 10)
 
         Dim top_start_x As Single = penguin(1).X + penguin(1).Width + 300
         Dim top_start_y As Single = penguin(1).Y + penguin(1).Height
@@ -439,12 +439,12 @@ Partial Public Class Form1
         Dim catcher As JLSgraphic
         Dim pusher As JLSgraphic
         Dim i As Integer
-        Dim bumper_add As Integer = 90
+        Dim ball_rise As Integer = 90
         Dim bumper_width, bumper_height As Integer
 
         bumper_height = 177
         bumper_width = 180
-        Dim gap As Integer = 83
+        Dim right_margin As Integer = 83
 
         Dim catcher_width As Integer = 160
         Dim catcher_height As Integer = 50
@@ -459,7 +459,7 @@ Partial Public Class Form1
         Keystrokes.up_pressed = True
         Keystrokes.pressed_esc = False
 
-        Dim sw As SoundPlayer = New SoundPlayer()
+        Dim hit_ball_sound As SoundPlayer = New SoundPlayer()
         Dim pusher_down As SoundPlayer = New SoundPlayer()
         Dim bumper_sound As SoundPlayer = New SoundPlayer()
         Dim ball_drop As SoundPlayer = New SoundPlayer()
@@ -481,12 +481,12 @@ Partial Public Class Form1
 
         ' On a 1024 by 768 form the pusher sits at x 811, y 591, and each ball rests 90 pixels
         ' above that at y 501.
-        init_JLSgraphic(pusher, appPath & "pinball_pusher.jpg", Me.Width - gap - 130, pusher_pos, "", "")
-        init_JLSgraphic(balls(1), appPath & "pinball_ball_gray.png", pusher.X + 100, pusher.Y - bumper_add, "", "")
+        init_JLSgraphic(pusher, appPath & "pinball_pusher.jpg", Me.Width - right_margin - 130, pusher_pos, "", "")
+        init_JLSgraphic(balls(1), appPath & "pinball_ball_gray.png", pusher.X + 100, pusher.Y - ball_rise, "", "")
         ' Balls 2 to 4 wait one pixel past the right edge, hidden until their turn.
-        init_JLSgraphic(balls(2), appPath & "pinball_ball_green.png", Me.Width + 1, pusher_pos - bumper_add, "", "")
-        init_JLSgraphic(balls(3), appPath & "pinball_ball_purple.png", Me.Width + 1, pusher_pos - bumper_add, "", "")
-        init_JLSgraphic(balls(4), appPath & "pinball_ball_red.png", Me.Width + 1, pusher_pos - bumper_add, "", "")
+        init_JLSgraphic(balls(2), appPath & "pinball_ball_green.png", Me.Width + 1, pusher_pos - ball_rise, "", "")
+        init_JLSgraphic(balls(3), appPath & "pinball_ball_purple.png", Me.Width + 1, pusher_pos - ball_rise, "", "")
+        init_JLSgraphic(balls(4), appPath & "pinball_ball_red.png", Me.Width + 1, pusher_pos - ball_rise, "", "")
 
         init_JLSgraphic(bumpers(1), appPath & "pinball_bumper_red_dim.png", pusher.X - bumper_width - 50, Me.Height - bumper_width - 50, appPath & "pinball_bumper_red_lit.png", "")
         init_JLSgraphic(bumpers(2), appPath & "pinball_bumper_green_dim.png", 150, 40, appPath & "pinball_bumper_green_lit.png", "")
@@ -530,9 +530,9 @@ Partial Public Class Form1
             move_JLSgraphic_Until(pusher, "UP", pusher_pos, setKillCycles / 6)
             pusher_down.Stop()
 
-            sw.SoundLocation = appPath & "pinball_pusher_hit_ball.wav"
-            sw.Load()
-            sw.Play()
+            hit_ball_sound.SoundLocation = appPath & "pinball_pusher_hit_ball.wav"
+            hit_ball_sound.Load()
+            hit_ball_sound.Play()
             bumper_sound.SoundLocation = appPath & "pinball_bumper.wav"
             ' Loaded once per launch before the first hop, then only replayed.
             bumper_sound.Load()
@@ -635,8 +635,8 @@ Partial Public Class Form1
         g.Clear(Color.Black)
         g.Dispose()
 
-        sw.Dispose()
-        sw = Nothing
+        hit_ball_sound.Dispose()
+        hit_ball_sound = Nothing
         bumper_sound.Dispose()
         bumper_sound = Nothing
         pusher_down.Dispose()
