@@ -81,8 +81,6 @@ Partial Public Class Form1
         pb4.Visible = True
         pb5.Visible = True
 
-        Dim MusicBGMP As New System.Media.SoundPlayer
-        Dim MusicMP As New System.Media.SoundPlayer
 
         If setBackgroundMusic = 1 Then
 
@@ -101,10 +99,10 @@ Partial Public Class Form1
 
         End If
 
-        Dim y_save As Integer
-        ' y_save is the Top that the next falling ring stops at. If pb2.Top is 600 and pb2.Height
+        Dim landing_y As Integer
+        ' landing_y is the Top that the next falling ring stops at. If pb2.Top is 600 and pb2.Height
         ' is 300, the first ring falls to 765.
-        y_save = pb2.Top + pb2.Height - 135
+        landing_y = pb2.Top + pb2.Height - 135
 
         initSwitchPrompt(1, 30, False)
         ' Seven presses: two for each of the three rings (lower the chain, then drop the ring) and
@@ -201,9 +199,9 @@ Partial Public Class Form1
                 animate_PBsprite(pb5, ring(ring_num), "FORWARD", 8, setKillCycles, True, 20)
                 rings_flipping.Stop()
                 rings_falling.Play()
-                ' Moves one pixel per tick until the ring reaches y_save, so the speed depends on
+                ' Moves one pixel per tick until the ring reaches landing_y, so the speed depends on
                 ' setKillCycles, not on the distance.
-                Do While pb5.Top < y_save
+                Do While pb5.Top < landing_y
                     pb5.Top = pb5.Top + 1
                     kill_time(setKillCycles, 1)
                     Application.DoEvents()
@@ -223,8 +221,8 @@ Partial Public Class Form1
 
                 ' Raises the landing height so the next ring stacks on this one. Each ring uses
                 ' its own gap: +10 here, -2 for the second ring and 0 for the third. A 100-pixel
-                ' ring moves y_save from 765 to 655.
-                y_save = y_save - pb5.Height - 10
+                ' ring moves landing_y from 765 to 655.
+                landing_y = landing_y - pb5.Height - 10
             End If
 
 
@@ -267,7 +265,7 @@ Partial Public Class Form1
                 animate_PBsprite(pb4, ring(ring_num), "FORWARD", 8, setKillCycles, True, 20)
                 rings_flipping.Stop()
                 rings_falling.Play()
-                Do While pb4.Top < y_save
+                Do While pb4.Top < landing_y
                     pb4.Top = pb4.Top + 1
                     kill_time(setKillCycles, 1)
                     Application.DoEvents()
@@ -276,7 +274,7 @@ Partial Public Class Form1
                 rings_falling.Stop()
                 playSyncSoundDX(appPath + "rings_crash.wav")
 
-                y_save = y_save - pb4.Height + 2
+                landing_y = landing_y - pb4.Height + 2
 
 
                 blocks_chain_up_down.PlayLooping()
@@ -326,7 +324,7 @@ Partial Public Class Form1
                 animate_PBsprite(pb3, ring(ring_num), "FORWARD", 8, setKillCycles, True, 20)
                 rings_flipping.Stop()
                 rings_falling.Play()
-                Do While pb3.Top < y_save
+                Do While pb3.Top < landing_y
                     pb3.Top = pb3.Top + 1
                     kill_time(setKillCycles, 1)
                     Application.DoEvents()
@@ -336,7 +334,7 @@ Partial Public Class Form1
                 playSyncSoundDX(appPath + "rings_crash.wav")
                 Sound.Stop()
 
-                y_save = y_save - pb3.Height
+                landing_y = landing_y - pb3.Height
 
             End If
 
@@ -400,7 +398,7 @@ Exit_Sub:
 
     End Sub
 
-    Sub [Cobbler]()
+    Sub Cobbler()
 
 
         Dim bench_compartment_spacing As Integer = 125
@@ -411,9 +409,9 @@ Exit_Sub:
         Dim peg(5) As JLSgraphic
 
 
-        Dim x As Integer
+        Dim peg_x As Integer
         Dim peg_old_Y As Integer
-        Dim GRAB As Integer
+        Dim strike As Integer
 
         clearPicBoxes()
 
@@ -423,7 +421,7 @@ Exit_Sub:
         up_pressed = True
         pressed_esc = False
 
-        Dim MusicMP As New System.Media.SoundPlayer
+        Dim hammer_sound As New System.Media.SoundPlayer
 
         If setBackgroundMusic = 1 Then
 
@@ -439,7 +437,7 @@ Exit_Sub:
             DX_BackgroundMusic.Play()
 
         End If
-        MusicMP.Stop()
+        hammer_sound.Stop()
 
         Dim g As Graphics = Me.CreateGraphics()
 
@@ -467,20 +465,20 @@ Exit_Sub:
 
         ' Pegs are 125 pixels apart, starting 15 pixels inside the middle bench piece. If pb3.Left
         ' is 300, they sit at 315, 440, 565, 690 and 815.
-        x = pb3.Left + 15
-        init_JLSgraphic(peg(1), appPath + "cobbler_peg_yellow.jpg", x, pb3.Top - 200, "", "")
+        peg_x = pb3.Left + 15
+        init_JLSgraphic(peg(1), appPath + "cobbler_peg_yellow.jpg", peg_x, pb3.Top - 200, "", "")
 
-        x = x + bench_compartment_spacing
-        init_JLSgraphic(peg(2), appPath + "cobbler_peg_blue.jpg", x, pb3.Top - 200, "", "")
+        peg_x = peg_x + bench_compartment_spacing
+        init_JLSgraphic(peg(2), appPath + "cobbler_peg_blue.jpg", peg_x, pb3.Top - 200, "", "")
 
-        x = x + bench_compartment_spacing
-        init_JLSgraphic(peg(3), appPath + "cobbler_peg_green.jpg", x, pb3.Top - 200, "", "")
+        peg_x = peg_x + bench_compartment_spacing
+        init_JLSgraphic(peg(3), appPath + "cobbler_peg_green.jpg", peg_x, pb3.Top - 200, "", "")
 
-        x = x + bench_compartment_spacing
-        init_JLSgraphic(peg(4), appPath + "cobbler_peg_red.jpg", x, pb3.Top - 200, "", "")
+        peg_x = peg_x + bench_compartment_spacing
+        init_JLSgraphic(peg(4), appPath + "cobbler_peg_red.jpg", peg_x, pb3.Top - 200, "", "")
 
-        x = x + bench_compartment_spacing
-        init_JLSgraphic(peg(5), appPath + "cobbler_peg_purple.jpg", x, pb3.Top - 200, "", "")
+        peg_x = peg_x + bench_compartment_spacing
+        init_JLSgraphic(peg(5), appPath + "cobbler_peg_purple.jpg", peg_x, pb3.Top - 200, "", "")
 
 
         init_JLSgraphic(cobbler_hammer, appPath + "cobbler_hammer.jpg", peg(1).X - 267, peg(1).Y - 225, "", "")
@@ -537,18 +535,18 @@ Exit_Sub:
 
             ' Each press strikes twice, and each strike drives the peg 70 pixels lower, so the peg
             ' sinks 140 pixels in all.
-            For GRAB = 1 To 2
+            For strike = 1 To 2
 
                 move_JLSgraphic_Until(cobbler_hammer, "DOWN", peg(peg_num).Y - cobbler_hammer.Height, setKillCycles / 2)
                 Sound.Stop()
 
-                If GRAB < 2 Then
-                    MusicMP.SoundLocation = appPath + "cobbler_hammer_in_wood.wav"
+                If strike < 2 Then
+                    hammer_sound.SoundLocation = appPath + "cobbler_hammer_in_wood.wav"
                 Else
-                    MusicMP.SoundLocation = appPath + "cobbler_hammer_in_wood.wav"
+                    hammer_sound.SoundLocation = appPath + "cobbler_hammer_in_wood.wav"
                 End If
-                MusicMP.Load()
-                MusicMP.Play()
+                hammer_sound.Load()
+                hammer_sound.Play()
                 move_JLSgraphic_Until(peg(peg_num), "DOWN", peg(peg_num).Y + 70, setKillCycles / 2)
 
                 move_JLSgraphic_Until(cobbler_hammer, "UP", peg_old_Y, setKillCycles)
@@ -684,7 +682,7 @@ Exit_Sub:
         Dim DX_BackgroundMusic As Microsoft.DirectX.AudioVideoPlayback.Audio
 
         Dim bell(4) As JLSgraphic
-        Dim shaker(4) As JLSgraphic
+        Dim banger(4) As JLSgraphic
 
 
         Dim bell_num As Integer
@@ -706,8 +704,8 @@ Exit_Sub:
         initPressesInfo(5)
 
         Dim skycolor As New Pen(Color.FromArgb(255, 0, 51, 153), 10)
-        Dim y_position As Integer
-        Dim persp_factor As Integer
+        Dim center_x As Integer
+        Dim center_y As Integer
 
         pb3.Image = System.Drawing.Image.FromFile(appPath + "bells_base.jpg")
         pb3.Left = (Me.Width - pb3.Width) / 2
@@ -718,33 +716,32 @@ Exit_Sub:
 
         ' The four bangers are loaded hidden at 0,0, then placed on the right, bottom, left and
         ' top edges of the base before they are shown.
-        init_JLSgraphic(shaker(1), appPath + "bells_banger_right.jpg", 0, 0, "", "HIDE")
-        init_JLSgraphic(shaker(2), appPath + "bells_banger_down.jpg", 0, 0, "", "HIDE")
-        init_JLSgraphic(shaker(3), appPath + "bells_banger_left.jpg", 0, 0, "", "HIDE")
-        init_JLSgraphic(shaker(4), appPath + "bells_banger_up.jpg", 0, 0, "", "HIDE")
+        init_JLSgraphic(banger(1), appPath + "bells_banger_right.jpg", 0, 0, "", "HIDE")
+        init_JLSgraphic(banger(2), appPath + "bells_banger_down.jpg", 0, 0, "", "HIDE")
+        init_JLSgraphic(banger(3), appPath + "bells_banger_left.jpg", 0, 0, "", "HIDE")
+        init_JLSgraphic(banger(4), appPath + "bells_banger_up.jpg", 0, 0, "", "HIDE")
 
-        shaker(1).X = pb3.Left + pb3.Width - shaker(1).Width
-        shaker(1).Y = pb3.Top + (pb3.Height - shaker(1).Height) / 2
-        shaker(2).X = pb3.Left + (pb3.Width - shaker(2).Width) / 2
-        shaker(2).Y = pb3.Top + pb3.Height - shaker(2).Height
-        shaker(3).X = pb3.Left
-        shaker(3).Y = pb3.Top + (pb3.Height - shaker(3).Height) / 2
-        shaker(4).X = pb3.Left + (pb3.Width - shaker(4).Width) / 2
-        shaker(4).Y = pb3.Top
+        banger(1).X = pb3.Left + pb3.Width - banger(1).Width
+        banger(1).Y = pb3.Top + (pb3.Height - banger(1).Height) / 2
+        banger(2).X = pb3.Left + (pb3.Width - banger(2).Width) / 2
+        banger(2).Y = pb3.Top + pb3.Height - banger(2).Height
+        banger(3).X = pb3.Left
+        banger(3).Y = pb3.Top + (pb3.Height - banger(3).Height) / 2
+        banger(4).X = pb3.Left + (pb3.Width - banger(4).Width) / 2
+        banger(4).Y = pb3.Top
 
-        init_JLSgraphic(bell(1), appPath + "bells_bell_1.jpg", shaker(1).X + 270, shaker(1).Y - 150, "", "")
-        init_JLSgraphic(bell(2), appPath + "bells_bell_2.jpg", shaker(2).X - 63, shaker(2).Y + 280, "", "")
-        init_JLSgraphic(bell(3), appPath + "bells_bell_3.jpg", shaker(3).X - 200, shaker(3).Y - 160, "", "")
-        init_JLSgraphic(bell(4), appPath + "bells_bell_4.jpg", shaker(4).X - 50, shaker(4).Y - 250, "", "")
+        init_JLSgraphic(bell(1), appPath + "bells_bell_1.jpg", banger(1).X + 270, banger(1).Y - 150, "", "")
+        init_JLSgraphic(bell(2), appPath + "bells_bell_2.jpg", banger(2).X - 63, banger(2).Y + 280, "", "")
+        init_JLSgraphic(bell(3), appPath + "bells_bell_3.jpg", banger(3).X - 200, banger(3).Y - 160, "", "")
+        init_JLSgraphic(bell(4), appPath + "bells_bell_4.jpg", banger(4).X - 50, banger(4).Y - 250, "", "")
 
         For bell_num = 1 To 4
-            show_JLSgraphic(shaker(bell_num))
+            show_JLSgraphic(banger(bell_num))
         Next
 
-        ' y_position comes from Left and Width, so it holds the horizontal centre of pb3;
-        ' persp_factor holds the vertical centre.
-        y_position = pb3.Left + pb3.Width / 2
-        persp_factor = pb3.Top + pb3.Height / 2
+        ' center_x and center_y hold the centre of pb3.
+        center_x = pb3.Left + pb3.Width / 2
+        center_y = pb3.Top + pb3.Height / 2
 
         ' Draws 10 circles around the base centre with r = 1, 11, ..., 91. Alpha falls from 254 to
         ' 164 as the diameter grows from 782 to 962.
@@ -752,7 +749,7 @@ Exit_Sub:
             skycolor.Dispose()
             skycolor = New Pen(Color.FromArgb(255 - r, 0, 51, 153), 10)
 
-            g.DrawEllipse(skycolor, y_position - 390 - r, persp_factor - 390 - r, 780 + r * 2, 780 + r * 2)
+            g.DrawEllipse(skycolor, center_x - 390 - r, center_y - 390 - r, 780 + r * 2, 780 + r * 2)
 
         Next
         skycolor.Dispose()
@@ -811,7 +808,7 @@ Exit_Sub:
 
             If bell_num = 1 Then
 
-                move_JLSgraphic_Until(shaker(bell_num), "RIGHT", bell(bell_num).X - shaker(bell_num).Width, setKillCycles)
+                move_JLSgraphic_Until(banger(bell_num), "RIGHT", bell(bell_num).X - banger(bell_num).Width, setKillCycles)
 
                 ' The shake loop below runs until DXLocalSound_is_playing is False, so the flag is
                 ' raised before Play starts the sound.
@@ -846,13 +843,13 @@ Exit_Sub:
                 soundeffect = Nothing
 
                 ' The banger goes back to its starting edge of the base, ready to be used again.
-                move_JLSgraphic_Until(shaker(bell_num), "LEFT", pb3.Left + pb3.Width - shaker(bell_num).Width, setKillCycles)
+                move_JLSgraphic_Until(banger(bell_num), "LEFT", pb3.Left + pb3.Width - banger(bell_num).Width, setKillCycles)
 
             End If
 
             If bell_num = 2 Then
 
-                move_JLSgraphic_Until(shaker(bell_num), "DOWN", bell(bell_num).Y - shaker(bell_num).Height, setKillCycles)
+                move_JLSgraphic_Until(banger(bell_num), "DOWN", bell(bell_num).Y - banger(bell_num).Height, setKillCycles)
 
                 DXLocalSound_is_playing = True
 
@@ -879,13 +876,13 @@ Exit_Sub:
                 soundeffect.Dispose()
                 soundeffect = Nothing
 
-                move_JLSgraphic_Until(shaker(bell_num), "UP", pb3.Top + pb3.Height - shaker(bell_num).Height, setKillCycles)
+                move_JLSgraphic_Until(banger(bell_num), "UP", pb3.Top + pb3.Height - banger(bell_num).Height, setKillCycles)
 
             End If
 
             If bell_num = 3 Then
 
-                move_JLSgraphic_Until(shaker(bell_num), "LEFT", bell(bell_num).X + bell(bell_num).Width, setKillCycles)
+                move_JLSgraphic_Until(banger(bell_num), "LEFT", bell(bell_num).X + bell(bell_num).Width, setKillCycles)
 
                 DXLocalSound_is_playing = True
 
@@ -913,13 +910,13 @@ Exit_Sub:
 
                 ' Moving "RIGHT" back to pb3.Left returns the left-hand banger to the edge it
                 ' started from.
-                move_JLSgraphic_Until(shaker(bell_num), "RIGHT", pb3.Left, setKillCycles)
+                move_JLSgraphic_Until(banger(bell_num), "RIGHT", pb3.Left, setKillCycles)
 
             End If
 
             If bell_num = 4 Then
 
-                move_JLSgraphic_Until(shaker(bell_num), "UP", bell(bell_num).Y + bell(bell_num).Height, setKillCycles)
+                move_JLSgraphic_Until(banger(bell_num), "UP", bell(bell_num).Y + bell(bell_num).Height, setKillCycles)
 
                 DXLocalSound_is_playing = True
 
@@ -946,7 +943,7 @@ Exit_Sub:
                 soundeffect.Dispose()
                 soundeffect = Nothing
 
-                move_JLSgraphic_Until(shaker(bell_num), "DOWN", pb3.Top, setKillCycles)
+                move_JLSgraphic_Until(banger(bell_num), "DOWN", pb3.Top, setKillCycles)
 
             End If
 
