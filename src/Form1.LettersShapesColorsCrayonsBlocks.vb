@@ -10,11 +10,6 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub Letters()
 
-        'Define Delay
-        Dim delay As Integer
-        delay = 125
-        Dim delay_a As Integer
-        delay_a = 200
 
         Dim graphic_answer(4), graphic_pulled(4) As JLSgraphic
         Dim i, j As Integer
@@ -215,19 +210,13 @@ out_letters:
     ''' Four presses: three shapes, then a press that only ends the activity.
     ''' </summary>
     Public Sub Shapes()
-        'Define Delay
-        Dim delay As Integer
-        delay = 125
-        Dim delay_a As Integer
-        delay_a = 200
 
-        Dim shapes_initial_x(3) As Integer
-        Dim shapes_final_x(3) As Integer
-        Dim graphic_shapes(3), graphic_shapes_button, graphic_base2 As JLSgraphic
+        Dim pointer_stop_x(3) As Integer
+        Dim graphic_shapes(3), graphic_pointer, graphic_base As JLSgraphic
         Dim j As Integer
-        Dim object_sound(3), shape_name(3) As String
+        Dim object_sound(3) As String
 
-        Dim domino_pusher_take_it_out_to_play As System.Media.SoundPlayer
+        Dim pointer_sound As System.Media.SoundPlayer
 
         Dim Background As Audio
 
@@ -241,7 +230,7 @@ out_letters:
         up_pressed = True
         pressed_esc = False
 
-        domino_pusher_take_it_out_to_play = New System.Media.SoundPlayer
+        pointer_sound = New System.Media.SoundPlayer
 
         'DirectX version
         If setBackgroundMusic = 1 Then
@@ -263,29 +252,29 @@ out_letters:
         initSwitchPrompt(0, LabelPressesInfo.Top - 160, False)
 
         'base
-        init_JLSgraphic(graphic_base2, appPath & "shapes_new_base.jpg", (Me.Width - 900) / 2, (Me.Height - 700) / 2, "", "")
+        init_JLSgraphic(graphic_base, appPath & "shapes_new_base.jpg", (Me.Width - 900) / 2, (Me.Height - 700) / 2, "", "")
 
-        'shape_4
-        init_JLSgraphic(graphic_shapes(1), appPath & "shapes_new_square.jpg", graphic_base2.X + 150, graphic_base2.Y + 50, "", "HIDE")
+        'square
+        init_JLSgraphic(graphic_shapes(1), appPath & "shapes_new_square.jpg", graphic_base.X + 150, graphic_base.Y + 50, "", "HIDE")
         object_sound(1) = appPath & "shapes_say_object_3.wav"
 
-        'shape_1
-        init_JLSgraphic(graphic_shapes(2), appPath & "shapes_new_circle.jpg", graphic_base2.X + 150, graphic_base2.Y + 50, "", "HIDE")
+        'circle
+        init_JLSgraphic(graphic_shapes(2), appPath & "shapes_new_circle.jpg", graphic_base.X + 150, graphic_base.Y + 50, "", "HIDE")
         object_sound(2) = appPath & "shapes_say_object_1.wav"
 
-        'shape_2
-        init_JLSgraphic(graphic_shapes(3), appPath & "shapes_new_triangle.jpg", graphic_base2.X + 150, graphic_base2.Y + 50, "", "HIDE")
+        'triangle
+        init_JLSgraphic(graphic_shapes(3), appPath & "shapes_new_triangle.jpg", graphic_base.X + 150, graphic_base.Y + 50, "", "HIDE")
         object_sound(3) = appPath & "shapes_say_object_2.wav"
 
         'Arrow
-        init_JLSgraphic(graphic_shapes_button, appPath & "shapes_new_pointer.jpg", graphic_base2.X + 223, graphic_base2.Y + 419, "", "")
+        init_JLSgraphic(graphic_pointer, appPath & "shapes_new_pointer.jpg", graphic_base.X + 223, graphic_base.Y + 419, "", "")
 
-        'shape_1_initial_x
-        shapes_initial_x(1) = graphic_base2.X + 300
-        'shape_2_initial_x
-        shapes_initial_x(2) = graphic_base2.X + 432
-        'shape_3_initial_x
-        shapes_initial_x(3) = graphic_base2.X + 565
+        'stop 1
+        pointer_stop_x(1) = graphic_base.X + 300
+        'stop 2
+        pointer_stop_x(2) = graphic_base.X + 432
+        'stop 3
+        pointer_stop_x(3) = graphic_base.X + 565
 
         For j = 1 To 4
 
@@ -312,13 +301,13 @@ out_letters:
                 Background.Pause()
             End If
 
-            domino_pusher_take_it_out_to_play.SoundLocation = appPath & "domino_pusher_sound.wav"
-            domino_pusher_take_it_out_to_play.Load()
-            domino_pusher_take_it_out_to_play.PlayLooping()
+            pointer_sound.SoundLocation = appPath & "domino_pusher_sound.wav"
+            pointer_sound.Load()
+            pointer_sound.PlayLooping()
 
             ' Stops grow with j (base + 300, 432, 565), so the pointer only travels rightward.
-            move_JLSgraphic_Until(graphic_shapes_button, "RIGHT", shapes_initial_x(j), setKillCycles)
-            domino_pusher_take_it_out_to_play.Stop()
+            move_JLSgraphic_Until(graphic_pointer, "RIGHT", pointer_stop_x(j), setKillCycles)
+            pointer_sound.Stop()
 
             ' graphic_shapes(j) and object_sound(j) share an index: 1 square, 2 circle, 3
             ' triangle.
@@ -361,8 +350,8 @@ out_shapes:
         'Clear the screen
         g.Clear(Color.Black)
         g.Dispose()
-        domino_pusher_take_it_out_to_play.Dispose()
-        domino_pusher_take_it_out_to_play = Nothing
+        pointer_sound.Dispose()
+        pointer_sound = Nothing
         activityStatus = "Finished the activity"
     End Sub
 
@@ -373,26 +362,19 @@ out_shapes:
     ''' </summary>
     Public Sub Colors()
 
-        'Define Delay
-        Dim delay As Integer
-        delay = 125
-        Dim delay_a As Integer
-        delay_a = 200
 
-
-        Dim colors_initial_x(4) As Integer
+        Dim color_order(4) As Integer
         Dim graphic_base, graphic_arrow, graphic_oval As JLSgraphic
         Dim graphic_colors_buttons(4) As JLSgraphic
         Dim j As Integer
         Dim x As Integer
-        Dim domino_pusher_take_it_out_to_play As System.Media.SoundPlayer
+        Dim arrow_sound As System.Media.SoundPlayer
         Dim drumroll_sound As System.Media.SoundPlayer
         Dim Background As Audio
         Dim g As Graphics
-        Dim temp As Integer
-        Dim a, b As Integer
+        Dim rand As Integer
+        Dim sand_x, sand_y As Integer
         Dim object_sound(4) As String
-        Dim click_color(4) As String
 
         clearPicBoxes()
 
@@ -402,7 +384,7 @@ out_shapes:
         up_pressed = True
         pressed_esc = False
 
-        domino_pusher_take_it_out_to_play = New System.Media.SoundPlayer
+        arrow_sound = New System.Media.SoundPlayer
         drumroll_sound = New System.Media.SoundPlayer
 
         'DirectX version
@@ -425,12 +407,12 @@ out_shapes:
 
         For j = 1 To 4
             ' Starts as 1,2,3,4 and is shuffled by swapping each slot with a random one.
-            colors_initial_x(j) = j
+            color_order(j) = j
         Next j
         For j = 1 To 4
             ' Rnd is below 1, so this is 1 to 4; e.g. Rnd 0.99 gives Int(4.96) = 4.
-            temp = Int((5 - 1) * Rnd() + 1)
-            switchIntegers(colors_initial_x(j), colors_initial_x(temp))
+            rand = Int((5 - 1) * Rnd() + 1)
+            switchIntegers(color_order(j), color_order(rand))
         Next j
 
         initSwitchPrompt(Me.Width - 71 - PicSwitch.Width, 1, True)
@@ -439,16 +421,16 @@ out_shapes:
         init_JLSgraphic(graphic_base, appPath & "colors_base.jpg", (Me.Width - 930) / 2, 170, "", "")
 
         'x left
-        a = graphic_base.X + 55
+        sand_x = graphic_base.X + 55
         'y top
-        b = graphic_base.Y + 50
+        sand_y = graphic_base.Y + 50
 
         'Buttons
         For j = 1 To 4
             ' Buttons are 180 px apart, the first at base X + 120 and the fourth at base X + 660;
             ' file names use the shuffled colour number, not the slot.
-            init_JLSgraphic(graphic_colors_buttons(j), appPath & "colors_buttons_" & LTrim(RTrim(Str((colors_initial_x(j))))) & "_dim.png", graphic_base.X - 60 + 180 * j, graphic_base.Y + 280, "", "")
-            object_sound(j) = appPath & "colors_say_" & LTrim(RTrim(Str((colors_initial_x(j))))) & ".wav"
+            init_JLSgraphic(graphic_colors_buttons(j), appPath & "colors_buttons_" & LTrim(RTrim(Str((color_order(j))))) & "_dim.png", graphic_base.X - 60 + 180 * j, graphic_base.Y + 280, "", "")
+            object_sound(j) = appPath & "colors_say_" & LTrim(RTrim(Str((color_order(j))))) & ".wav"
         Next j
 
         'Arrow
@@ -456,10 +438,10 @@ out_shapes:
 
         'Oval Black to fill the sand
         init_JLSgraphic(graphic_oval, appPath & "colors_oval_black.png", 0, 0, "", "HIDE")
-        ' a and b anchor the sand strip; seven black ovals 120 px apart are drawn from a to a +
-        ' 720.
-        graphic_oval.X = a
-        graphic_oval.Y = b
+        ' sand_x and sand_y anchor the sand strip; seven black ovals 120 px apart are drawn from
+        ' sand_x to sand_x + 720.
+        graphic_oval.X = sand_x
+        graphic_oval.Y = sand_y
         For x = 1 To 7
             show_JLSgraphic(graphic_oval)
             graphic_oval.X = graphic_oval.X + 120
@@ -488,23 +470,23 @@ out_shapes:
                 Background.Pause()
             End If
 
-            domino_pusher_take_it_out_to_play.SoundLocation = appPath & "domino_pusher_sound.wav"
-            domino_pusher_take_it_out_to_play.Load()
-            domino_pusher_take_it_out_to_play.PlayLooping()
+            arrow_sound.SoundLocation = appPath & "domino_pusher_sound.wav"
+            arrow_sound.Load()
+            arrow_sound.PlayLooping()
 
             ' Centres the arrow under button j; a 150 px button and a 50 px arrow put it 50 px in.
             move_JLSgraphic_Until(graphic_arrow, "RIGHT", graphic_colors_buttons(j).X + (graphic_colors_buttons(j).Width - graphic_arrow.Width) / 2, setKillCycles)
-            domino_pusher_take_it_out_to_play.Stop()
+            arrow_sound.Stop()
 
             playSyncSoundDX(appPath & "shapes_next.wav")
 
             ' Built from the shuffled number, so the spoken colour matches the button's image.
-            playSyncSoundDX(appPath & "colors_say_" & LTrim(RTrim(Str((colors_initial_x(j))))) & ".wav")
+            playSyncSoundDX(appPath & "colors_say_" & LTrim(RTrim(Str((color_order(j))))) & ".wav")
 
             'Oval which fills the sand
-            init_JLSgraphic(graphic_oval, appPath & "colors_oval_" & LTrim(RTrim(Str((colors_initial_x(j))))) & ".png", 0, 0, "", "HIDE")
-            graphic_oval.X = a
-            graphic_oval.Y = b
+            init_JLSgraphic(graphic_oval, appPath & "colors_oval_" & LTrim(RTrim(Str((color_order(j))))) & ".png", 0, 0, "", "HIDE")
+            graphic_oval.X = sand_x
+            graphic_oval.Y = sand_y
 
             drumroll_sound.SoundLocation = appPath & "colors_drumroll.wav"
             drumroll_sound.Load()
@@ -530,8 +512,8 @@ out_shapes:
                 Timer_Frame.Enabled = False
 
             Next x
-            ' After the loop X has run to a + 840, so it is put back to the strip start.
-            graphic_oval.X = a
+            ' After the loop X has run to sand_x + 840, so it is put back to the strip start.
+            graphic_oval.X = sand_x
             drumroll_sound.Stop()
             playSyncSoundDX(appPath & "colors_cymbols.wav")
 
@@ -567,8 +549,8 @@ out_colors:
         g.Clear(Color.Black)
         g.Dispose()
 
-        domino_pusher_take_it_out_to_play.Dispose()
-        domino_pusher_take_it_out_to_play = Nothing
+        arrow_sound.Dispose()
+        arrow_sound = Nothing
         drumroll_sound.Dispose()
         drumroll_sound = Nothing
         activityStatus = "Finished the activity"
@@ -582,16 +564,16 @@ out_colors:
     ''' </summary>
     Public Sub Crayons()
 
-        Const delay As Integer = 100
+        Const dance_steps As Integer = 100
         Dim colors(5) As Integer
-        Dim i, Index As Integer
+        Dim i, rand As Integer
         Dim graphic_crayons(5) As JLSgraphic
         Dim CrayonSound As Audio
         Dim g As Graphics
-        Dim save_settings_kill_cycles As Double
+        Dim crayon_kill_cycles As Double
 
         ' Every crayon move uses twice setKillCycles.
-        save_settings_kill_cycles = setKillCycles * 2
+        crayon_kill_cycles = setKillCycles * 2
 
         clearPicBoxes()
 
@@ -613,8 +595,8 @@ out_colors:
 
         For i = 1 To 5
             ' Gives 1 to 5, so any of the five colours can swap into each slot.
-            Index = Int((5 - 1 + 1) * Rnd() + 1)
-            switchIntegers(colors(i), colors(Index))
+            rand = Int((5 - 1 + 1) * Rnd() + 1)
+            switchIntegers(colors(i), colors(rand))
         Next i
 
         ' Only the first two shuffled colours are shown, at 20% and 65% of the form height less
@@ -657,27 +639,27 @@ out_colors:
                 ' until X is 100 or less.
                 Do While graphic_crayons(i).X < Me.Width - 300
 
-                    move_JLSgraphic_Amount(graphic_crayons(i), 1, 0.25, delay, save_settings_kill_cycles, 0)
-                    move_JLSgraphic_Amount(graphic_crayons(i), 0, -1, delay - 75, save_settings_kill_cycles, 0)
+                    move_JLSgraphic_Amount(graphic_crayons(i), 1, 0.25, dance_steps, crayon_kill_cycles, 0)
+                    move_JLSgraphic_Amount(graphic_crayons(i), 0, -1, dance_steps - 75, crayon_kill_cycles, 0)
                 Loop
-                move_JLSgraphic_Until(graphic_crayons(i), "UP", graphic_crayons(i).Y - 20, save_settings_kill_cycles)
+                move_JLSgraphic_Until(graphic_crayons(i), "UP", graphic_crayons(i).Y - 20, crayon_kill_cycles)
                 Do While graphic_crayons(i).X > 100
-                    move_JLSgraphic_Amount(graphic_crayons(i), -1, 0.25, delay, save_settings_kill_cycles, 0)
-                    move_JLSgraphic_Amount(graphic_crayons(i), 0, -1, delay - 75, save_settings_kill_cycles, 0)
+                    move_JLSgraphic_Amount(graphic_crayons(i), -1, 0.25, dance_steps, crayon_kill_cycles, 0)
+                    move_JLSgraphic_Amount(graphic_crayons(i), 0, -1, dance_steps - 75, crayon_kill_cycles, 0)
                 Loop
             End If
 
             If i = 2 Then
                 Do While graphic_crayons(i).X < Me.Width - 300
 
-                    move_JLSgraphic_Amount(graphic_crayons(i), 1, 0.5, delay - 25, save_settings_kill_cycles, 0)
-                    move_JLSgraphic_Amount(graphic_crayons(i), 1, -0.5, delay - 25, save_settings_kill_cycles, 0)
+                    move_JLSgraphic_Amount(graphic_crayons(i), 1, 0.5, dance_steps - 25, crayon_kill_cycles, 0)
+                    move_JLSgraphic_Amount(graphic_crayons(i), 1, -0.5, dance_steps - 25, crayon_kill_cycles, 0)
                 Loop
-                move_JLSgraphic_Until(graphic_crayons(i), "UP", graphic_crayons(i).Y - 20, save_settings_kill_cycles)
+                move_JLSgraphic_Until(graphic_crayons(i), "UP", graphic_crayons(i).Y - 20, crayon_kill_cycles)
 
                 Do While graphic_crayons(i).X > 100
-                    move_JLSgraphic_Amount(graphic_crayons(i), -1, 0.5, delay - 25, save_settings_kill_cycles, 0)
-                    move_JLSgraphic_Amount(graphic_crayons(i), -1, -0.5, delay - 25, save_settings_kill_cycles, 0)
+                    move_JLSgraphic_Amount(graphic_crayons(i), -1, 0.5, dance_steps - 25, crayon_kill_cycles, 0)
+                    move_JLSgraphic_Amount(graphic_crayons(i), -1, -0.5, dance_steps - 25, crayon_kill_cycles, 0)
                 Loop
             End If
             CrayonSound.Stop()
