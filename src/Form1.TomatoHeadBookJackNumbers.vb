@@ -269,7 +269,7 @@ killIT:
 
         Dim song As Audio
         Dim crank, cranklid As JLSsprite
-        Dim knightTORBERO As JLSgraphic
+        Dim jackTORBERO As JLSgraphic
 
         Dim i, rndIndex As Integer
         Dim randBox(5) As Integer
@@ -322,7 +322,7 @@ killIT:
 
             ' Object and lid are re-created each round, so every pop starts with a closed lid and
             ' the object inside the box.
-            init_JLSgraphic(knightTORBERO, appPath & "jack_in_the_box_pop_" & LTrim(RTrim(Str(randBox(i)))) & ".jpg", crank.X + 50, crank.Y, "", "")
+            init_JLSgraphic(jackTORBERO, appPath & "jack_in_the_box_pop_" & LTrim(RTrim(Str(randBox(i)))) & ".jpg", crank.X + 50, crank.Y, "", "")
             init_PBsprite(pb4, cranklid, appPath & "jackbox_open", 1, crank.X + 30, crank.Y - 100, 8, "jpg")
             pb4.Visible = True
 
@@ -345,12 +345,12 @@ killIT:
 
             If setBackgroundMusic = 1 Then song.Pause()
 
-            Dim okSound As Audio
+            Dim leadInSound As Audio
 
             DXLocalSound_is_playing = True
-            okSound = Audio.FromFile(appPath & "jack_in_the_box_1_before.wav")
-            AddHandler okSound.Ending, AddressOf DXLocalSoundEnds
-            okSound.Play()
+            leadInSound = Audio.FromFile(appPath & "jack_in_the_box_1_before.wav")
+            AddHandler leadInSound.Ending, AddressOf DXLocalSoundEnds
+            leadInSound.Play()
 
             ' The crank turns one frame per pass while the lead-in sound plays. The flag is
             ' checked between steps so the crank stops within one frame of the sound ending.
@@ -362,9 +362,9 @@ killIT:
                 kill_time(setKillCycles * 24, 1)
             End While
 
-            okSound.Stop()
-            okSound.Dispose()
-            okSound = Nothing
+            leadInSound.Stop()
+            leadInSound.Dispose()
+            leadInSound = Nothing
 
             lidOpenSound.SoundLocation = appPath & "jack_in_the_box_open_lid.wav"
             lidOpenSound.Load()
@@ -382,7 +382,7 @@ killIT:
             objUpSound.Play()
             ' Rises until its bottom edge reaches crank.Y, fully out of the box, and later sinks
             ' back to crank.Y.
-            move_JLSgraphic_Until(knightTORBERO, "UP", crank.Y - knightTORBERO.Height, setKillCycles / 2)
+            move_JLSgraphic_Until(jackTORBERO, "UP", crank.Y - jackTORBERO.Height, setKillCycles / 2)
             objUpSound.Stop()
 
             playSyncSoundDX(appPath & "Jack_in_the_Box_object_on_top.wav")
@@ -392,7 +392,7 @@ killIT:
             objDownSound.Load()
 
             objDownSound.Play()
-            move_JLSgraphic_Until(knightTORBERO, "DOWN", crank.Y, setKillCycles / 2)
+            move_JLSgraphic_Until(jackTORBERO, "DOWN", crank.Y, setKillCycles / 2)
             objDownSound.Stop()
 
             pb4.Visible = True
@@ -449,7 +449,7 @@ killIT:
         Dim song As Audio
 
         Dim i, j As Integer
-        Dim actions(4) As JLSgraphic
+        Dim tiles(4) As JLSgraphic
         clearPicBoxes()
         ' Eight presses in all: two rounds of four tiles, 1 to 4 then 5 to 8. Every press lifts a
         ' tile, with no separate closing press.
@@ -486,22 +486,22 @@ killIT:
         For i = 1 To 2
 
             If i = 1 Then
-                init_JLSgraphic(actions(1), appPath & "numbers_1.png", pb3.Left + 120, pb3.Top, "", "")
-                init_JLSgraphic(actions(2), appPath & "numbers_2.png", pb3.Left + 270, pb3.Top, "", "")
-                init_JLSgraphic(actions(3), appPath & "numbers_3.png", pb3.Left + 420, pb3.Top, "", "")
-                init_JLSgraphic(actions(4), appPath & "numbers_4.png", pb3.Left + 570, pb3.Top, "", "")
+                init_JLSgraphic(tiles(1), appPath & "numbers_1.png", pb3.Left + 120, pb3.Top, "", "")
+                init_JLSgraphic(tiles(2), appPath & "numbers_2.png", pb3.Left + 270, pb3.Top, "", "")
+                init_JLSgraphic(tiles(3), appPath & "numbers_3.png", pb3.Left + 420, pb3.Top, "", "")
+                init_JLSgraphic(tiles(4), appPath & "numbers_4.png", pb3.Left + 570, pb3.Top, "", "")
             End If
 
             If i = 2 Then
-                init_JLSgraphic(actions(1), appPath & "numbers_5.png", pb3.Left + 120, pb3.Top, "", "")
-                init_JLSgraphic(actions(2), appPath & "numbers_6.png", pb3.Left + 270, pb3.Top, "", "")
-                init_JLSgraphic(actions(3), appPath & "numbers_7.png", pb3.Left + 420, pb3.Top, "", "")
-                init_JLSgraphic(actions(4), appPath & "numbers_8.png", pb3.Left + 570, pb3.Top, "", "")
+                init_JLSgraphic(tiles(1), appPath & "numbers_5.png", pb3.Left + 120, pb3.Top, "", "")
+                init_JLSgraphic(tiles(2), appPath & "numbers_6.png", pb3.Left + 270, pb3.Top, "", "")
+                init_JLSgraphic(tiles(3), appPath & "numbers_7.png", pb3.Left + 420, pb3.Top, "", "")
+                init_JLSgraphic(tiles(4), appPath & "numbers_8.png", pb3.Left + 570, pb3.Top, "", "")
             End If
 
             For j = 1 To 4
                 ' Each tile first peeks 12 pixels above the box before any press.
-                move_JLSgraphic_Until(actions(j), "UP", pb3.Top - 12, setKillCycles)
+                move_JLSgraphic_Until(tiles(j), "UP", pb3.Top - 12, setKillCycles)
             Next j
 
             For j = 1 To 4
@@ -532,7 +532,7 @@ killIT:
 
                 liftSound.Play()
                 ' A press lifts the tile until its bottom sits 5 pixels below the box top.
-                move_JLSgraphic_Until(actions(j), "UP", pb3.Top - actions(j).Height + 5, setKillCycles)
+                move_JLSgraphic_Until(tiles(j), "UP", pb3.Top - tiles(j).Height + 5, setKillCycles)
                 liftSound.Stop()
 
                 If i = 1 And j = 1 Then playSyncSoundDX(appPath & "numbers_say_number_1.wav")
@@ -561,7 +561,7 @@ killIT:
                 pushSound.Load()
 
                 pushSound.PlayLooping()
-                move_JLSgraphic_Until(actions(j), "DOWN", pb3.Top + 2, setKillCycles)
+                move_JLSgraphic_Until(tiles(j), "DOWN", pb3.Top + 2, setKillCycles)
                 pushSound.Stop()
 
             Next j
