@@ -24,77 +24,77 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub Spin_and_Listen_Music()
 
-        Dim k, cw, i As Integer
+        Dim frame, rand, i As Integer
 
-        Dim glv As Graphics
+        Dim g As Graphics
 
-        Dim some_switches() As Integer
+        Dim stop_frame() As Integer
 
-        Dim delay As Integer = 16
+        Dim num_frames As Integer = 16
 
-        Dim note() As String
+        Dim slot_sound() As String
 
-        Dim say_note() As String
+        Dim slot_name_sound() As String
 
-        Dim what_plays_if_correct() As String
+        Dim lit_picture() As String
 
-        Dim p As Integer
+        Dim slot As Integer
 
         Dim background_music As Audio
 
         Dim spinner As JLSsprite
         Dim background_pic As JLSgraphic
-        Dim right_answer As JLSgraphic
+        Dim lit_graphic As JLSgraphic
 
-        Dim spin_and_listen_music_length As Integer
-        Dim spin_and_listen_music_height As Integer
-        Dim current_sun_x_pos As Integer
-        Dim current_sun_y_pos As Integer
-        Dim sng As System.Media.SoundPlayer
+        Dim picture_width As Integer
+        Dim picture_height As Integer
+        Dim spinner_x As Integer
+        Dim spinner_y As Integer
+        Dim spin_sound As System.Media.SoundPlayer
         Dim starting_x_pixel, starting_y_pixel As Integer
 
 
-        spin_and_listen_music_length = 710
-        spin_and_listen_music_height = 710
-        p = 0
+        picture_width = 710
+        picture_height = 710
+        slot = 0
 
-        ReDim some_switches(4)
-        ReDim note(4)
-        ReDim say_note(4)
-        ReDim what_plays_if_correct(4)
+        ReDim stop_frame(4)
+        ReDim slot_sound(4)
+        ReDim slot_name_sound(4)
+        ReDim lit_picture(4)
 
-        some_switches(1) = 2
-        note(1) = "spin_and_listen_guitar.wav"
-        say_note(1) = "spin_and_listen_say_guitar.wav"
-        what_plays_if_correct(1) = "spin_and_listen_music_lit_1.png"
+        stop_frame(1) = 2
+        slot_sound(1) = "spin_and_listen_guitar.wav"
+        slot_name_sound(1) = "spin_and_listen_say_guitar.wav"
+        lit_picture(1) = "spin_and_listen_music_lit_1.png"
 
-        some_switches(2) = 6
-        note(2) = "spin_and_listen_piano.wav"
-        say_note(2) = "spin_and_listen_say_piano.wav"
-        what_plays_if_correct(2) = "spin_and_listen_music_lit_2.png"
+        stop_frame(2) = 6
+        slot_sound(2) = "spin_and_listen_piano.wav"
+        slot_name_sound(2) = "spin_and_listen_say_piano.wav"
+        lit_picture(2) = "spin_and_listen_music_lit_2.png"
 
-        some_switches(3) = 10
-        note(3) = "spin_and_listen_xylophone.wav"
-        say_note(3) = "spin_and_listen_say_xylophone.wav"
-        what_plays_if_correct(3) = "spin_and_listen_music_lit_3.png"
+        stop_frame(3) = 10
+        slot_sound(3) = "spin_and_listen_xylophone.wav"
+        slot_name_sound(3) = "spin_and_listen_say_xylophone.wav"
+        lit_picture(3) = "spin_and_listen_music_lit_3.png"
 
-        some_switches(4) = 14
-        note(4) = "spin_and_listen_trumpet.wav"
-        say_note(4) = "spin_and_listen_say_trumpet.wav"
-        what_plays_if_correct(4) = "spin_and_listen_music_lit_4.png"
+        stop_frame(4) = 14
+        slot_sound(4) = "spin_and_listen_trumpet.wav"
+        slot_name_sound(4) = "spin_and_listen_say_trumpet.wav"
+        lit_picture(4) = "spin_and_listen_music_lit_4.png"
 
         ' The frame count starts at 16, the last of the spinner's 16 frames.
-        k = 16
+        frame = 16
         Randomize()
         ' Swap each slot with a random slot from 1 to 4. All four parallel arrays move together,
         ' so each stop frame keeps its own sound, spoken name and lit picture. Rnd() is below 1,
-        ' so cw is always 1 to 4 and index 0 stays unused.
+        ' so rand is always 1 to 4 and index 0 stays unused.
         For i = 1 To 4
-            cw = CInt(Int((4 * Rnd()) + 1))
-            switchStrings(note(i), note(cw))
-            switchStrings(say_note(i), say_note(cw))
-            switchStrings(what_plays_if_correct(i), what_plays_if_correct(cw))
-            switchIntegers(some_switches(i), some_switches(cw))
+            rand = CInt(Int((4 * Rnd()) + 1))
+            switchStrings(slot_sound(i), slot_sound(rand))
+            switchStrings(slot_name_sound(i), slot_name_sound(rand))
+            switchStrings(lit_picture(i), lit_picture(rand))
+            switchIntegers(stop_frame(i), stop_frame(rand))
 
         Next
 
@@ -105,7 +105,7 @@ Partial Public Class Form1
         ' Clear a leftover Esc so a press from before this activity does not end it at once.
         Keystrokes.pressed_esc = False
 
-        sng = New System.Media.SoundPlayer()
+        spin_sound = New System.Media.SoundPlayer()
         ' background_music is only created when setBackgroundMusic is 1, and every later use
         ' checks the same flag. The flag must not change while the activity runs.
         If (setBackgroundMusic = 1) Then
@@ -123,21 +123,21 @@ Partial Public Class Form1
         End If
         Sound.Stop()
 
-        glv = CreateGraphics()
-        glv.Clear(Color.Black)
+        g = CreateGraphics()
+        g.Clear(Color.Black)
 
-        starting_x_pixel = CInt((Me.Width - spin_and_listen_music_length) / 2)
+        starting_x_pixel = CInt((Me.Width - picture_width) / 2)
         ' The extra 30 lifts the picture 15 px above centre. For example, Height 768 gives (768 −
         ' 710 − 30) / 2 = 14.
-        starting_y_pixel = CInt((Me.Height - spin_and_listen_music_height - 30) / 2)
+        starting_y_pixel = CInt((Me.Height - picture_height - 30) / 2)
 
         init_JLSgraphic(background_pic, appPath & "spin_and_listen_music.png", starting_x_pixel, starting_y_pixel, "", "")
 
         ' The spinner sits at this fixed offset inside the 710 × 710 background picture.
-        current_sun_x_pos = background_pic.X + 227
-        current_sun_y_pos = background_pic.Y + 225
+        spinner_x = background_pic.X + 227
+        spinner_y = background_pic.Y + 225
 
-        init_JLSsprite(spinner, appPath & "spinner", CInt("16"), current_sun_x_pos, current_sun_y_pos, delay, "png")
+        init_JLSsprite(spinner, appPath & "spinner", 16, spinner_x, spinner_y, num_frames, "png")
 
         initSwitchPrompt(1, 1, False)
 
@@ -176,45 +176,43 @@ Partial Public Class Form1
                 background_music.Pause()
             End If
 
-            sng.SoundLocation = appPath & "spinner_move.wav"
-            sng.Load()
-            sng.PlayLooping()
+            spin_sound.SoundLocation = appPath & "spinner_move.wav"
+            spin_sound.Load()
+            spin_sound.PlayLooping()
 
-            ' k is not advanced for these 80 steps. 80 is 5 × 16, whole turns of the 16-frame
-            ' spinner, so k still matches the frame shown only while this count stays a multiple
-            ' of the frame count.
-            animate_JLSsprite(spinner, "FORWARD", delay * 5, 1, True, 10)
+            ' frame is not advanced for these 80 steps. 80 is 5 × 16, whole turns of the 16-frame
+            ' spinner, so frame still matches the frame shown only while this count stays a
+            ' multiple of the frame count.
+            animate_JLSsprite(spinner, "FORWARD", num_frames * 5, 1, True, 10)
 
-            ' p runs 1 to 4 over the four spins, so each slot is revealed exactly once.
-            p = p + 1
+            ' slot runs 1 to 4 over the four spins, so each slot is revealed exactly once.
+            slot = slot + 1
 
-            If p > 4 Then
-                p = 1
+            If slot > 4 Then
+                slot = 1
             End If
 
-            ' k tracks which of the 16 spinner frames is showing. Step one frame at a time until
-            ' it reaches the target frame for slot p. Example: k = 16 and a target of 6 takes six
-            ' steps, 16 → 1 → 2 … → 6.
-            Do Until (k = some_switches(p))
+            ' frame tracks which of the 16 spinner frames is showing. Step one frame at a time until
+            ' it reaches the target frame of the slot. Example: frame = 16 and a target of 6 takes
+            ' six steps, 16 → 1 → 2 … → 6.
+            Do Until (frame = stop_frame(slot))
 
-                k = k + 1
+                frame = frame + 1
 
-                ' delay doubles as the frame count here, so changing delay also moves the point
-                ' where the frame number wraps.
-                If k > delay Then
-                    k = 1
+                If frame > num_frames Then
+                    frame = 1
                 End If
 
                 animate_JLSsprite(spinner, "FORWARD", 1, 1, True, 10)
 
             Loop
 
-            sng.Stop()
+            spin_sound.Stop()
 
-            init_JLSgraphic(right_answer, appPath & what_plays_if_correct(i), starting_x_pixel, starting_y_pixel, "", "")
+            init_JLSgraphic(lit_graphic, appPath & lit_picture(i), starting_x_pixel, starting_y_pixel, "", "")
 
-            playSyncSoundDX(appPath & say_note(p))
-            playSyncSoundDX(appPath & note(p))
+            playSyncSoundDX(appPath & slot_name_sound(slot))
+            playSyncSoundDX(appPath & slot_sound(slot))
 
             ' Redrawing the plain background covers the lit picture before the next spin.
             init_JLSgraphic(background_pic, appPath & "spin_and_listen_music.png", starting_x_pixel, starting_y_pixel, "", "")
@@ -248,10 +246,10 @@ finished:
 
         Toy_Over()
 
-        glv.Clear(Color.Black)
-        glv.Dispose()
-        sng.Dispose()
-        sng = Nothing
+        g.Clear(Color.Black)
+        g.Dispose()
+        spin_sound.Dispose()
+        spin_sound = Nothing
         activityStatus = "Finished the activity"
 
     End Sub
@@ -263,77 +261,77 @@ finished:
     ''' </summary>
     Public Sub Spin_and_Listen_Animals()
 
-        Dim k, cw, i As Integer
+        Dim frame, rand, i As Integer
 
-        Dim glv As Graphics
-        Dim some_switches() As Integer
+        Dim g As Graphics
+        Dim stop_frame() As Integer
 
-        Dim delay As Integer = 16
+        Dim num_frames As Integer = 16
 
-        Dim note() As String
+        Dim slot_sound() As String
 
-        Dim say_note() As String
+        Dim slot_name_sound() As String
 
-        Dim what_plays_if_correct() As String
+        Dim lit_picture() As String
 
-        Dim p As Integer
+        Dim slot As Integer
 
-        Dim sng As System.Media.SoundPlayer
+        Dim spin_sound As System.Media.SoundPlayer
 
         Dim background_music As Audio
 
         Dim spinner As JLSsprite
 
         Dim background_pic As JLSgraphic
-        Dim right_answer As JLSgraphic
+        Dim lit_graphic As JLSgraphic
 
-        Dim spin_and_listen_music_length As Integer
-        Dim spin_and_listen_music_height As Integer
-        Dim current_sun_x_pos As Integer
-        Dim current_sun_y_pos As Integer
+        Dim picture_width As Integer
+        Dim picture_height As Integer
+        Dim spinner_x As Integer
+        Dim spinner_y As Integer
 
 
-        spin_and_listen_music_length = 710
-        spin_and_listen_music_height = 710
+        picture_width = 710
+        picture_height = 710
 
         Dim starting_x_pixel, starting_y_pixel As Integer
 
-        p = 0
-        ReDim some_switches(4)
-        ReDim note(4)
-        ReDim say_note(4)
-        ReDim what_plays_if_correct(4)
+        slot = 0
+        ReDim stop_frame(4)
+        ReDim slot_sound(4)
+        ReDim slot_name_sound(4)
+        ReDim lit_picture(4)
 
 
-        some_switches(1) = 2
-        note(1) = "spin_animals_dog.wav"
-        say_note(1) = "spin_and_listen_say_dog.wav"
-        what_plays_if_correct(1) = "spin_and_listen_animals_lit_1.png"
+        stop_frame(1) = 2
+        slot_sound(1) = "spin_animals_dog.wav"
+        slot_name_sound(1) = "spin_and_listen_say_dog.wav"
+        lit_picture(1) = "spin_and_listen_animals_lit_1.png"
 
-        some_switches(2) = 6
-        note(2) = "spin_animals_horse.wav"
-        say_note(2) = "spin_and_listen_say_horse.wav"
-        what_plays_if_correct(2) = "spin_and_listen_animals_lit_2.png"
+        stop_frame(2) = 6
+        slot_sound(2) = "spin_animals_horse.wav"
+        slot_name_sound(2) = "spin_and_listen_say_horse.wav"
+        lit_picture(2) = "spin_and_listen_animals_lit_2.png"
 
-        some_switches(3) = 10
-        note(3) = "spin_animals_rooster.wav"
-        say_note(3) = "spin_and_listen_say_rooster.wav"
-        what_plays_if_correct(3) = "spin_and_listen_animals_lit_3.png"
+        stop_frame(3) = 10
+        slot_sound(3) = "spin_animals_rooster.wav"
+        slot_name_sound(3) = "spin_and_listen_say_rooster.wav"
+        lit_picture(3) = "spin_and_listen_animals_lit_3.png"
 
-        some_switches(4) = 14
-        note(4) = "spin_animals_cat.wav"
-        say_note(4) = "spin_and_listen_say_cat.wav"
-        what_plays_if_correct(4) = "spin_and_listen_animals_lit_4.png"
+        stop_frame(4) = 14
+        slot_sound(4) = "spin_animals_cat.wav"
+        slot_name_sound(4) = "spin_and_listen_say_cat.wav"
+        lit_picture(4) = "spin_and_listen_animals_lit_4.png"
 
 
-        k = 16
+        frame = 16
         Randomize()
         For i = 1 To 4
-            cw = CInt(Int((4 * Rnd()) + 1))
-            switchStrings(note(i), note(cw))
-            switchStrings(say_note(i), say_note(cw))
-            switchStrings(what_plays_if_correct(i), what_plays_if_correct(cw))
-            switchIntegers(some_switches(i), some_switches(cw))
+            rand = CInt(Int((4 * Rnd()) + 1))
+            switchStrings(slot_sound(i), slot_sound(rand))
+            switchStrings(slot_name_sound(i), slot_name_sound(rand))
+            switchStrings(lit_picture(i), lit_picture(rand))
+            switchIntegers(stop_frame(i), stop_frame(rand))
         Next
 
         clearPicBoxes()
@@ -342,7 +340,7 @@ finished:
         Keystrokes.up_pressed = True
         Keystrokes.pressed_esc = False
 
-        sng = New System.Media.SoundPlayer()
+        spin_sound = New System.Media.SoundPlayer()
         If (setBackgroundMusic = 1) Then
             musicNum = musicNum + 1
             If (musicNum > NumBackgroundSongs) Then
@@ -353,25 +351,25 @@ finished:
             background_music.Play()
         End If
 
-        glv = CreateGraphics()
+        g = CreateGraphics()
 
-        glv.Clear(Color.Black)
+        g.Clear(Color.Black)
 
-        starting_x_pixel = CInt((Me.Width - spin_and_listen_music_length) / 2)
+        starting_x_pixel = CInt((Me.Width - picture_width) / 2)
 
-        starting_y_pixel = CInt((Me.Height - spin_and_listen_music_height - 30) / 2)
+        starting_y_pixel = CInt((Me.Height - picture_height - 30) / 2)
 
         init_JLSgraphic(background_pic, appPath & "spin_and_listen_animals.png", starting_x_pixel, starting_y_pixel, "", "")
 
-        current_sun_x_pos = background_pic.X + 227
-        current_sun_y_pos = background_pic.Y + 225
+        spinner_x = background_pic.X + 227
+        spinner_y = background_pic.Y + 225
 
-        init_JLSsprite(spinner, appPath & "spinner", CInt("16"), current_sun_x_pos, current_sun_y_pos, delay, "png")
+        init_JLSsprite(spinner, appPath & "spinner", 16, spinner_x, spinner_y, num_frames, "png")
 
         initSwitchPrompt(1, 1, False)
         ' The spinner sound is loaded once here, since the same file loops on every spin.
-        sng.SoundLocation = appPath & "spinner_move.wav"
-        sng.Load()
+        spin_sound.SoundLocation = appPath & "spinner_move.wav"
+        spin_sound.Load()
 
         For i = 1 To 5
 
@@ -402,37 +400,37 @@ finished:
                 background_music.Pause()
             End If
 
-            sng.PlayLooping()
+            spin_sound.PlayLooping()
 
-            ' As in the music spinner, k is not advanced for these 80 steps, five whole turns of
+            ' As in the music spinner, frame is not advanced for these 80 steps, five whole turns of
             ' 16 frames.
-            animate_JLSsprite(spinner, "FORWARD", delay * 5, 1, True, 10)
+            animate_JLSsprite(spinner, "FORWARD", num_frames * 5, 1, True, 10)
 
-            p = p + 1
+            slot = slot + 1
 
-            If p > 4 Then
-                p = 1
+            If slot > 4 Then
+                slot = 1
             End If
 
-            ' Step frame by frame until the spinner shows slot p's frame, wrapping after frame 16.
-            Do Until (k = some_switches(p))
+            ' Step frame by frame until the spinner shows the slot's frame, wrapping after frame 16.
+            Do Until (frame = stop_frame(slot))
 
-                k = k + 1
+                frame = frame + 1
 
-                If k > delay Then
-                    k = 1
+                If frame > num_frames Then
+                    frame = 1
                 End If
 
                 animate_JLSsprite(spinner, "FORWARD", 1, 1, True, 10)
 
             Loop
 
-            sng.Stop()
+            spin_sound.Stop()
 
-            init_JLSgraphic(right_answer, appPath & what_plays_if_correct(i), starting_x_pixel, starting_y_pixel, "", "")
+            init_JLSgraphic(lit_graphic, appPath & lit_picture(i), starting_x_pixel, starting_y_pixel, "", "")
 
-            playSyncSoundDX(appPath & say_note(p))
-            playSyncSoundDX(appPath & note(p))
+            playSyncSoundDX(appPath & slot_name_sound(slot))
+            playSyncSoundDX(appPath & slot_sound(slot))
 
             init_JLSgraphic(background_pic, appPath & "spin_and_listen_animals.png", starting_x_pixel, starting_y_pixel, "", "")
 
@@ -462,10 +460,10 @@ finished:
         Timer_Switch_Visible.Enabled = False
 
         Toy_Over()
-        glv.Clear(Color.Black)
-        glv.Dispose()
-        sng.Dispose()
-        sng = Nothing
+        g.Clear(Color.Black)
+        g.Dispose()
+        spin_sound.Dispose()
+        spin_sound = Nothing
         activityStatus = "Finished the activity"
 
     End Sub
@@ -477,30 +475,28 @@ finished:
     ''' </summary>
     Public Sub Calculate_Initial_Speed()
 
-        Dim start_seconds, seconds_since As Double
+        Dim kill_cycles, elapsed_seconds As Double
 
         Dim circle_count As Integer = 30
         Dim current_time_span As TimeSpan
         Dim filename As String
         Dim g As Graphics
-        Dim canx, filenum As Integer
+        Dim circle_index As Integer
         Dim red, green, blue As Integer
-        Dim animation_speed As New Random()
-        Dim write_it_out_file As FileStream
+        Dim rnd_generator As New Random()
+        Dim out_file As FileStream
         Dim writer As StreamWriter
         Dim myPen As Pen
         Dim myRect As Rectangle
 
-        Dim vmid, hmid As Integer
-        Dim hwidth As Integer
+        Dim center_x, center_y As Integer
+        Dim diameter As Integer
 
-        filenum = 0
 
-        Dim hsum As Single = 0
-        start_seconds = 1
+        kill_cycles = 1
         Dim time_to_wait As Double = 0.8
-        vmid = CInt(Me.Width / 2)
-        hmid = CInt(Me.Height / 2)
+        center_x = CInt(Me.Width / 2)
+        center_y = CInt(Me.Height / 2)
         ' Once aobj_initial_speed.txt exists, calibration never runs again. Deleting that file
         ' makes it run on the next call.
         If File.Exists(appPath & "aobj_initial_speed.txt") = True Then
@@ -525,28 +521,27 @@ CalibrationTry1:
 
         Randomize()
 
-        canx = 0
+        circle_index = 0
         ' Next's upper bound is exclusive, so each channel starts between 150 and 254.
-        red = animation_speed.Next(150, 255)
-        green = animation_speed.Next(150, 255)
-        blue = animation_speed.Next(150, 255)
+        red = rnd_generator.Next(150, 255)
+        green = rnd_generator.Next(150, 255)
+        blue = rnd_generator.Next(150, 255)
         myPen = New Pen(Color.FromArgb(255, red, green, blue), 10)
-        myRect = New Rectangle(CInt(vmid - hwidth / 2), CInt(hmid - hwidth / 2), hwidth, hwidth)
-        For hwidth = 1 To 100
+        myRect = New Rectangle(CInt(center_x - diameter / 2), CInt(center_y - diameter / 2), diameter, diameter)
+        For diameter = 1 To 100
 
-            canx = canx + 1
-            If canx > circle_count Then
-                canx = 1
-                red = animation_speed.Next(150, 255)
-                green = animation_speed.Next(150, 255)
-                blue = animation_speed.Next(150, 255)
+            circle_index = circle_index + 1
+            If circle_index > circle_count Then
+                circle_index = 1
+                red = rnd_generator.Next(150, 255)
+                green = rnd_generator.Next(150, 255)
+                blue = rnd_generator.Next(150, 255)
             End If
             myPen = New Pen(Color.FromArgb(255, red, green, blue), 10)
 
-            ' start_seconds is the busy-wait cycle count handed to kill_time, not a number of
-            ' seconds.
-            kill_time(start_seconds, 6)
-            myRect = New Rectangle(CInt(vmid - hwidth / 2), CInt(hmid - hwidth / 2), hwidth, hwidth)
+            ' kill_cycles is the busy-wait cycle count handed to kill_time.
+            kill_time(kill_cycles, 6)
+            myRect = New Rectangle(CInt(center_x - diameter / 2), CInt(center_y - diameter / 2), diameter, diameter)
             g.DrawEllipse(myPen, myRect)
 
             ' Darken by 3 per circle, floored at 0. A new colour comes every 30 circles, so a
@@ -563,30 +558,30 @@ CalibrationTry1:
         end_time = Now
 
         current_time_span = end_time.Subtract(start_time)
-        seconds_since = current_time_span.TotalSeconds
+        elapsed_seconds = current_time_span.TotalSeconds
 
         ' Keep the first cycle count that makes 100 circles take longer than 0.8 s. Otherwise add
         ' 50000 and redraw, so the saved value is 1 + 50000 × n, e.g. 100001 after two retries.
-        If seconds_since > time_to_wait Then
+        If elapsed_seconds > time_to_wait Then
 
         Else
-            start_seconds = start_seconds + 50000
-            GoTo calibrationtry1
+            kill_cycles = kill_cycles + 50000
+            GoTo CalibrationTry1
 
         End If
 
         filename = appPath & "student_1111_options.lgn"
         ' CreateNew throws on an existing file, so any old options file is deleted first.
         If File.Exists(filename) Then File.Delete(filename)
-        write_it_out_file = New FileStream(filename, FileMode.CreateNew, FileAccess.Write, FileShare.Write)
-        writer = New StreamWriter(write_it_out_file)
+        out_file = New FileStream(filename, FileMode.CreateNew, FileAccess.Write, FileShare.Write)
+        writer = New StreamWriter(out_file)
         ' The lines carry no keys, so their order is the file layout. The 1111 on the next line
         ' matches the student_1111 file name.
         writer.WriteLine("Teacher")
         writer.WriteLine(Str(1111))
         ' Str puts a leading space before a positive number, so this line reads " 100001" rather
         ' than "100001".
-        writer.WriteLine(Str(start_seconds))
+        writer.WriteLine(Str(kill_cycles))
         writer.WriteLine(Str(1))
         writer.WriteLine(Str(1))
         writer.WriteLine("")
@@ -602,17 +597,17 @@ CalibrationTry1:
         writer.WriteLine(Str(2))
         writer.Flush()
         writer.Close()
-        write_it_out_file.Close()
+        out_file.Close()
 
         filename = appPath & "aobj_initial_speed.txt"
         ' CreateNew throws if the file already exists. It cannot exist here, because the method
         ' returns early when it does.
-        write_it_out_file = New FileStream(filename, FileMode.CreateNew, FileAccess.Write, FileShare.Write)
-        writer = New StreamWriter(write_it_out_file)
-        writer.WriteLine(Str(start_seconds))
+        out_file = New FileStream(filename, FileMode.CreateNew, FileAccess.Write, FileShare.Write)
+        writer = New StreamWriter(out_file)
+        writer.WriteLine(Str(kill_cycles))
         writer.Flush()
         writer.Close()
-        write_it_out_file.Close()
+        out_file.Close()
 
         MsgBox("Calibration Complete")
 
@@ -649,13 +644,11 @@ CalibrationTry1:
     ''' </summary>
     Public Sub Busy_box()
 
-        Dim l, i, j As Integer
-        Dim cirrad, front As Integer
+        Dim since_new_color, i, j As Integer
+        Dim cirrad, button As Integer
 
         Dim g As Graphics
-        Dim delay As Integer = 16
 
-        Dim p As Integer
 
         Dim prog_brush As TextureBrush
 
@@ -664,19 +657,18 @@ CalibrationTry1:
         Dim spinner As JLSsprite
 
         Dim background_pic As JLSgraphic
-        Dim busy_box_length As Integer
+        Dim busy_box_width As Integer
         Dim busy_box_height As Integer
 
         Dim red, green, blue As Integer
         Dim rnd_generator As New Random()
         Dim starting_x_pixel, starting_y_pixel As Integer
-        Dim start_x_pixel_array(3), start_y_pixel_array(3) As Integer
+        Dim control_x(3), control_y(3) As Integer
         Dim circle_count As Integer = 30
-        Dim app_buttons(5) As String
-        Dim dh As Single
+        Dim button_pictures(5) As String
 
 
-        busy_box_length = 900
+        busy_box_width = 900
         busy_box_height = 582
 
         Dim prog_bitmap As New Bitmap(appPath & "aobj_brush_black.jpg")
@@ -687,7 +679,6 @@ CalibrationTry1:
         Dim myRect As Rectangle
 
         j = 1
-        p = 0
         myRect = New Rectangle(1, 1, 1, 1)
         myPen = New Pen(Color.FromArgb(255, 1, 1, 1), 10)
         clearPicBoxes()
@@ -696,12 +687,11 @@ CalibrationTry1:
         Keystrokes.up_pressed = True
         Keystrokes.pressed_esc = False
 
-        dh = 0.0
-        app_buttons(1) = appPath & "busy_box_button_green.png"
-        app_buttons(2) = appPath & "busy_box_button_blue.png"
-        app_buttons(3) = appPath & "busy_box_button_red.png"
-        app_buttons(4) = appPath & "busy_box_button_yellow.png"
-        app_buttons(5) = appPath & "busy_box_button_purple.png"
+        button_pictures(1) = appPath & "busy_box_button_green.png"
+        button_pictures(2) = appPath & "busy_box_button_blue.png"
+        button_pictures(3) = appPath & "busy_box_button_red.png"
+        button_pictures(4) = appPath & "busy_box_button_yellow.png"
+        button_pictures(5) = appPath & "busy_box_button_purple.png"
 
         If (setBackgroundMusic = 1) Then
             musicNum = musicNum + 1
@@ -718,21 +708,21 @@ CalibrationTry1:
         g = CreateGraphics()
         g.Clear(Color.Black)
 
-        starting_x_pixel = CInt((Me.Width - busy_box_length) / 2)
+        starting_x_pixel = CInt((Me.Width - busy_box_width) / 2)
         starting_y_pixel = CInt((Me.Height - busy_box_height - 30) / 2)
 
         init_JLSgraphic(background_pic, appPath & "busy_box.jpg", starting_x_pixel, starting_y_pixel, "", "")
 
         ' Centre points of the three controls on the busy box picture. Index 0 is unused.
-        start_x_pixel_array(1) = starting_x_pixel + 174   'start_circle time button
-        start_y_pixel_array(1) = starting_y_pixel + 287
+        control_x(1) = starting_x_pixel + 174   'start_circle time button
+        control_y(1) = starting_y_pixel + 287
 
-        start_x_pixel_array(2) = starting_x_pixel + 450   'dialer
-        start_y_pixel_array(2) = starting_y_pixel + 287
+        control_x(2) = starting_x_pixel + 450   'dialer
+        control_y(2) = starting_y_pixel + 287
 
 
-        start_x_pixel_array(3) = starting_x_pixel + 732   'show_colors
-        start_y_pixel_array(3) = starting_y_pixel + 295
+        control_x(3) = starting_x_pixel + 732   'show_colors
+        control_y(3) = starting_y_pixel + 295
 
         initSwitchPrompt(1, 1, False)
 
@@ -771,27 +761,27 @@ CalibrationTry1:
             If (i = 1) And (j = 1) Then
 
                 Randomize()
-                l = 0
+                since_new_color = 0
 
                 red = rnd_generator.Next(150, 255)
                 green = rnd_generator.Next(150, 255)
                 blue = rnd_generator.Next(150, 255)
-                myRect = New Rectangle(CInt(start_x_pixel_array(i) - cirrad / 2), CInt(start_y_pixel_array(i) - cirrad / 2), cirrad, cirrad)
+                myRect = New Rectangle(CInt(control_x(i) - cirrad / 2), CInt(control_y(i) - cirrad / 2), cirrad, cirrad)
                 myPen = New Pen(Color.FromArgb(255, red, green, blue), 10)
 
-                Dim kaboom_sound As New System.Media.SoundPlayer()
-                kaboom_sound.SoundLocation = appPath & "busy_box_circles_start.wav"
-                kaboom_sound.Load()
+                Dim circles_sound As New System.Media.SoundPlayer()
+                circles_sound.SoundLocation = appPath & "busy_box_circles_start.wav"
+                circles_sound.Load()
                 ' Play returns at once, so the sound runs while the circles grow. Stop cuts it off
                 ' if it is longer.
-                kaboom_sound.Play()
+                circles_sound.Play()
 
                 ' Grow rings from 1 to 209 px, with a new colour every 30 rings.
                 For cirrad = 1 To 209
 
-                    l = l + 1
-                    If l > circle_count Then
-                        l = 1
+                    since_new_color = since_new_color + 1
+                    If since_new_color > circle_count Then
+                        since_new_color = 1
                         red = rnd_generator.Next(150, 255)
                         green = rnd_generator.Next(150, 255)
                         blue = rnd_generator.Next(150, 255)
@@ -800,7 +790,7 @@ CalibrationTry1:
                     myPen = New Pen(Color.FromArgb(255, red, green, blue), 10)
 
                     kill_time(setKillCycles, 6)
-                    myRect = New Rectangle(CInt(start_x_pixel_array(i) - cirrad / 2), CInt(start_y_pixel_array(i) - cirrad / 2), cirrad, cirrad)
+                    myRect = New Rectangle(CInt(control_x(i) - cirrad / 2), CInt(control_y(i) - cirrad / 2), cirrad, cirrad)
                     g.DrawEllipse(myPen, myRect)
 
                     red = red - 3
@@ -812,9 +802,9 @@ CalibrationTry1:
 
                 Next
 
-                kaboom_sound.Stop()
-                kaboom_sound.Dispose()
-                kaboom_sound = Nothing
+                circles_sound.Stop()
+                circles_sound.Dispose()
+                circles_sound = Nothing
 
                 Dim beep_sound As New System.Media.SoundPlayer()
                 beep_sound.SoundLocation = appPath & "busy_box_circles_stop.wav"
@@ -828,7 +818,7 @@ CalibrationTry1:
                     myPen.Dispose()
                     myPen = New Pen(Color.FromArgb(255, 0, 0, 0), 10)
                     kill_time(setKillCycles, 6)
-                    myRect = New Rectangle(CInt(start_x_pixel_array(i) - cirrad / 2), CInt(start_y_pixel_array(i) - cirrad / 2), cirrad, cirrad)
+                    myRect = New Rectangle(CInt(control_x(i) - cirrad / 2), CInt(control_y(i) - cirrad / 2), cirrad, cirrad)
                     g.DrawEllipse(myPen, myRect)
                 Next
 
@@ -839,36 +829,36 @@ CalibrationTry1:
 
             If (i = 2) And (j = 2) Then
 
-                Dim smear_sound As New System.Media.SoundPlayer()
-                smear_sound.SoundLocation = appPath & "busy_box_propeller_spinning.wav"
-                smear_sound.Load()
+                Dim toy_sound As New System.Media.SoundPlayer()
+                toy_sound.SoundLocation = appPath & "busy_box_propeller_spinning.wav"
+                toy_sound.Load()
 
-                smear_sound.PlayLooping()
+                toy_sound.PlayLooping()
 
-                init_JLSsprite(spinner, appPath & "busy_box_propeller", CInt("1"),
-                start_x_pixel_array(i) - 103, start_y_pixel_array(i) - 103, 8, "png")
+                init_JLSsprite(spinner, appPath & "busy_box_propeller", 1,
+                control_x(i) - 103, control_y(i) - 103, 8, "png")
                 For cirrad = 1 To 10
 
                     animate_JLSsprite(spinner, "FORWARD", 8, setKillCycles * 5, True, 20)
 
                 Next cirrad
 
-                smear_sound.Stop()
-                smear_sound.Dispose()
-                smear_sound = Nothing
+                toy_sound.Stop()
+                toy_sound.Dispose()
+                toy_sound = Nothing
 
             End If
 
             If (i = 2) And (j = 1) Then
 
-                Dim smear_sound As New System.Media.SoundPlayer()
-                smear_sound.SoundLocation = appPath & "busy_box_spinning.wav"
-                smear_sound.Load()
+                Dim toy_sound As New System.Media.SoundPlayer()
+                toy_sound.SoundLocation = appPath & "busy_box_spinning.wav"
+                toy_sound.Load()
 
-                smear_sound.Play()
+                toy_sound.Play()
 
-                init_JLSsprite(spinner, appPath & "busy_box_dial", CInt("1"),
-                start_x_pixel_array(i) - 105, start_y_pixel_array(i) - 105, 6, "png")
+                init_JLSsprite(spinner, appPath & "busy_box_dial", 1,
+                control_x(i) - 105, control_y(i) - 105, 6, "png")
 
                 For cirrad = 1 To 16
 
@@ -876,37 +866,37 @@ CalibrationTry1:
 
                 Next cirrad
 
-                smear_sound.Stop()
-                smear_sound.Dispose()
-                smear_sound = Nothing
+                toy_sound.Stop()
+                toy_sound.Dispose()
+                toy_sound = Nothing
             End If
 
             If (i = 1) And (j = 2) Then
 
-                Dim smear_sound As New System.Media.SoundPlayer()
+                Dim toy_sound As New System.Media.SoundPlayer()
 
-                smear_sound.SoundLocation = appPath & "busy_box_radar_start.wav"
-                smear_sound.Load()
+                toy_sound.SoundLocation = appPath & "busy_box_radar_start.wav"
+                toy_sound.Load()
 
-                smear_sound.PlayLooping()
+                toy_sound.PlayLooping()
 
                 Dim start_slice, end_slice As Integer
 
                 Randomize()
-                l = 0
+                since_new_color = 0
                 red = rnd_generator.Next(150, 255)
                 green = rnd_generator.Next(150, 255)
                 blue = rnd_generator.Next(150, 255)
                 myPen = New Pen(Color.FromArgb(255, red, green, blue), 1)
 
-                myRect = New Rectangle(start_x_pixel_array(i) - CInt(6 * 35 / 2), start_y_pixel_array(i) - CInt(6 * 35 / 2), 6 * 35, 6 * 35)
+                myRect = New Rectangle(control_x(i) - CInt(6 * 35 / 2), control_y(i) - CInt(6 * 35 / 2), 6 * 35, 6 * 35)
 
                 ' Draws 180 one-degree slices, one every 2 degrees from 1 to 359. A new colour
                 ' comes every 20 slices, darkening 5 each, so a colour falls by at most 100.
                 For cirrad = 1 To 360 Step 2
-                    l = l + 1
-                    If l > 20 Then
-                        l = 1
+                    since_new_color = since_new_color + 1
+                    If since_new_color > 20 Then
+                        since_new_color = 1
                         red = rnd_generator.Next(150, 255)
                         green = rnd_generator.Next(150, 255)
                         blue = rnd_generator.Next(150, 255)
@@ -935,9 +925,9 @@ CalibrationTry1:
 
                 Next
 
-                smear_sound.Stop()
-                smear_sound.Dispose()
-                smear_sound = Nothing
+                toy_sound.Stop()
+                toy_sound.Dispose()
+                toy_sound = Nothing
 
                 Dim beep_sound As New System.Media.SoundPlayer()
                 beep_sound.SoundLocation = appPath & "busy_box_radar_stop.wav"
@@ -950,7 +940,7 @@ CalibrationTry1:
                     myPen.Dispose()
                     myPen = New Pen(Color.FromArgb(255, 0, 0, 0), 10)
                     kill_time(setKillCycles, 6)
-                    myRect = New Rectangle(CInt(start_x_pixel_array(i) - cirrad / 2), CInt(start_y_pixel_array(i) - cirrad / 2), cirrad, cirrad)
+                    myRect = New Rectangle(CInt(control_x(i) - cirrad / 2), CInt(control_y(i) - cirrad / 2), cirrad, cirrad)
                     g.DrawEllipse(myPen, myRect)
                 Next
 
@@ -961,7 +951,7 @@ CalibrationTry1:
 
             If (i = 3) And (j = 2) Then
 
-                init_JLSgraphic(background_pic, appPath & "busy_box_cuckoo_clock.png", start_x_pixel_array(i) - 110, start_y_pixel_array(i) - 110, "", "")
+                init_JLSgraphic(background_pic, appPath & "busy_box_cuckoo_clock.png", control_x(i) - 110, control_y(i) - 110, "", "")
                 For cirrad = 1 To 4
 
                     ' Set the flag before Play. The wait below ends only when the flag turns
@@ -986,10 +976,10 @@ CalibrationTry1:
 
             If (i = 3) And (j = 1) Then
 
-                ' Show the five button colours in app_buttons order, with one pinball sound each.
-                For front = 1 To 5
+                ' Show the five button colours in button_pictures order, with one pinball sound each.
+                For button = 1 To 5
 
-                    init_JLSgraphic(background_pic, app_buttons(front), start_x_pixel_array(i) - 110, start_y_pixel_array(i) - 110, "", "")
+                    init_JLSgraphic(background_pic, button_pictures(button), control_x(i) - 110, control_y(i) - 110, "", "")
 
                     DXLocalSound_is_playing = True
                     Dim pinball_sound As Audio = Audio.FromFile(appPath & "busy_box_pinball.wav")
