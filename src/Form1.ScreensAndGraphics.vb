@@ -165,8 +165,6 @@ Partial Public Class Form1
     Private Sub show_calibration_object()
         Dim graph As Graphics
         Dim bmp As Bitmap
-        Dim x As Integer
-        Dim i As Double
 
 
         graph = GroupBox1.CreateGraphics
@@ -240,7 +238,6 @@ Partial Public Class Form1
         Dim studentinfo As System.IO.DirectoryInfo
         Dim dirFileInfo As System.IO.FileInfo
 
-        Dim filename As String = ""
         Dim line As String
         Dim i As Integer
         Dim streamReader1 As StreamReader
@@ -306,14 +303,11 @@ Partial Public Class Form1
         Dim dirFileInfo As System.IO.FileInfo
 
 
-        Dim filename As String
         Dim line As String
         Dim i As Integer
-        Dim reading_students As Boolean
         Dim streamReader1 As StreamReader
         Dim j As Integer
 
-        filename = ""
         clearPicBoxes()
         Application.DoEvents()
         ListLogon.Items.Clear()
@@ -484,10 +478,7 @@ Partial Public Class Form1
         Dim studentinfo As System.IO.DirectoryInfo
         Dim dirFileInfo As System.IO.FileInfo
 
-        Dim filename As String = ""
         Dim line As String
-        Dim i As Integer
-        Dim reading_students As Boolean
         Dim streamReader1 As StreamReader
 
 
@@ -664,9 +655,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Toy_Over()
-        Dim musicDX As Audio
+        Dim rewardSound As Audio
         Dim graph As Graphics
-        Dim aPen As Object
+        Dim aPen As Pen
         Dim rewardImage As JLSgraphic
         Dim i As Integer
         Dim nextToyImage As JLSgraphic
@@ -697,26 +688,26 @@ Partial Public Class Form1
             If currentReward > 7 Then currentReward = 1
             clearPicBoxes()
             graph.Clear(Color.Black)
-            init_JLSgraphic(rewardImage, rewardTextNames(currentReward), 0, 0, "", "HIDE")
+            init_JLSgraphic(rewardImage, rewardImageFilenames(currentReward), 0, 0, "", "HIDE")
             ' The first, hidden call only measures the reward image so this call can centre it.
             ' For example, a form 1024 wide and an image 400 wide gives X = (1024 - 400) / 2 =
             ' 312.
-            init_JLSgraphic(rewardImage, rewardTextNames(currentReward), (Me.Width - rewardImage.Width) / 2, (Me.Height - rewardImage.Height) / 2)
+            init_JLSgraphic(rewardImage, rewardImageFilenames(currentReward), (Me.Width - rewardImage.Width) / 2, (Me.Height - rewardImage.Height) / 2)
             ' The flag is raised before Play so the wait loop below cannot see a stale False. The
             ' Ending handler clears it.
             DXRewardSound_is_playing = True
-            musicDX = Audio.FromFile(rewardFilenames(currentReward))
-            AddHandler musicDX.Ending, AddressOf DXRewardSoundEnds
-            musicDX.Play()
+            rewardSound = Audio.FromFile(rewardFilenames(currentReward))
+            AddHandler rewardSound.Ending, AddressOf DXRewardSoundEnds
+            rewardSound.Play()
 
             ' This busy-waits until DXRewardSoundEnds runs. DoEvents keeps the form painting and
             ' lets the Ending event get through meanwhile.
             Do While DXRewardSound_is_playing = True
                 Application.DoEvents()
             Loop
-            musicDX.Stop()
-            musicDX.Dispose()
-            musicDX = Nothing
+            rewardSound.Stop()
+            rewardSound.Dispose()
+            rewardSound = Nothing
             ' This pause after the reward sound comes before the screen is cleared.
             TORBERO_sleep(0.8)
 
@@ -733,9 +724,9 @@ Partial Public Class Form1
             init_JLSgraphic(nextToyImage, appPath & "aobj_next_toy.png", (Me.Width - 789) / 2, (Me.Height - 109) / 2)
         End If
 
-        Dim music_toy_over_is_finished As Audio
-        music_toy_over_is_finished = Audio.FromFile(appPath & "aobj_toy_over_curtain.wav")
-        music_toy_over_is_finished.Play()
+        Dim curtainSound As Audio
+        curtainSound = Audio.FromFile(appPath & "aobj_toy_over_curtain.wav")
+        curtainSound.Play()
 
         aPen = New Pen(Color.FromArgb(122, 255, 255, 255), 1)
         ' The first pass draws translucent white slanted lines from both edges inward until they
@@ -757,11 +748,11 @@ Partial Public Class Form1
         graph.Dispose()
         graph = Nothing
 
-        aPen.dispose
-        apen = nothing
-        music_toy_over_is_finished.Stop()
-        music_toy_over_is_finished.Dispose()
-        music_toy_over_is_finished = Nothing
+        aPen.Dispose()
+        aPen = Nothing
+        curtainSound.Stop()
+        curtainSound.Dispose()
+        curtainSound = Nothing
 
     End Sub
 End Class

@@ -19,7 +19,7 @@ Partial Public Class Form1
         For i = 1 To 7
             audioPromptFilenames(i) = appPath & "aobj_audio_prompt_" & LTrim(RTrim(Str(i))) & ".wav"
             rewardFilenames(i) = appPath & "aobj_reward_" & LTrim(RTrim(Str(i))) & ".wav"
-            rewardTextNames(i) = appPath & "aobj_reward_" & LTrim(RTrim(Str(i))) & ".png"
+            rewardImageFilenames(i) = appPath & "aobj_reward_" & LTrim(RTrim(Str(i))) & ".png"
         Next i
 
         ' A shuffled order of the background songs, which the toys step through with musicNum.

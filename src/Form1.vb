@@ -49,7 +49,6 @@ Partial Public Class Form1
 #Region "Form-wide declarations"
     Public changeKillCycle As Double
     Public stopSpeedTest As Boolean
-    Public gloabl_ii As Integer
 
 #End Region
 
@@ -64,7 +63,7 @@ Partial Public Class Form1
     ''' Each of these arrays has 8 slots, index 0 to 7. Code that fills them must stay within that
     ''' range, or it raises an IndexOutOfRangeException.
     ''' </summary>
-    Public audioPromptFilenames(7) As String, rewardFilenames(7) As String, rewardTextNames(7) As String
+    Public audioPromptFilenames(7) As String, rewardFilenames(7) As String, rewardImageFilenames(7) As String
     Public currentAudioPromptIndex As Integer
     Public currentActivity As String
     Public playWithToyAgain As Boolean
