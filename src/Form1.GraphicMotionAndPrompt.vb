@@ -10,7 +10,7 @@ Partial Public Class Form1
 
 #End Region
 
-#Region "Subroutines and functions NOALM"
+#Region "Subroutines and functions"
 	Private Sub swing_JLSgraphic(ByRef parm_JLSgraphic As JLSgraphic, ByVal parm_direction As String, ByVal parm_killtime As Double)
 		Dim x As Integer
 		Dim i As Integer
@@ -21,7 +21,7 @@ Partial Public Class Form1
 		g = Me.CreateGraphics
 
 		Dim bgBrush As New SolidBrush(Color.Black)
-		Dim bmp As Bitmap = CType(Image.FromFile(parm_JLSgraphic.filename), Bitmap)
+		Dim bmp As Bitmap = Image.FromFile(parm_JLSgraphic.filename)
 		bmp.SetResolution(96, 96)
 
 		If parm_direction = "UP" Then
@@ -77,7 +77,7 @@ Partial Public Class Form1
 		Dim g As Graphics
 		g = Me.CreateGraphics
 
-		Dim bmp As Bitmap = CType(Image.FromFile(parm_JLSgraphic.filename), Bitmap)
+		Dim bmp As Bitmap = Image.FromFile(parm_JLSgraphic.filename)
 		bmp.SetResolution(96, 96)
 
 		If parm_direction = "UP" Then
@@ -127,7 +127,7 @@ Partial Public Class Form1
 		' swap
 		switchStrings(parm_JLSgraphic.filename, parm_JLSgraphic.alt_filename)
 
-		Dim bmp As Bitmap = CType(Image.FromFile(parm_JLSgraphic.filename), Bitmap)
+		Dim bmp As Bitmap = Image.FromFile(parm_JLSgraphic.filename)
 		bmp.SetResolution(96, 96)
 
 		' The picture is drawn at natural size at the stored position. From here on, the
@@ -147,7 +147,7 @@ Partial Public Class Form1
 
 		' Frame files are named base_N.ext, so "dog", 3 and "png" give "dog_3.png". Str adds a
 		' leading space that the trims remove.
-		Dim bmp As Bitmap = CType(Image.FromFile(parm_filename & "_" & LTrim(RTrim(Str(parm_startingFrame))) & "." & parm_extension), Bitmap)
+		Dim bmp As Bitmap = Image.FromFile(parm_filename & "_" & LTrim(RTrim(Str(parm_startingFrame))) & "." & parm_extension)
 		bmp.SetResolution(96, 96)
 		g.DrawImage(bmp, parm_x, parm_y)
 
@@ -324,14 +324,14 @@ Partial Public Class Form1
 
 		Dim myX As Integer
 		Dim myY As Integer
-		Dim myX_5 As Double = 0
-		Dim myY_5 As Double = 0
+		Dim exactX As Double = 0
+		Dim exactY As Double = 0
 		Dim myTime As Double
 		Dim myTimeInc As Double
 
 		'  accel
-		myX_5 = parm_JLSgraphic.X
-		myY_5 = parm_JLSgraphic.Y
+		exactX = parm_JLSgraphic.X
+		exactY = parm_JLSgraphic.Y
 
 		If parm_accel_time <> 0 Then
 			' The delay shrinks in equal steps from parm_killtime toward parm_accel_time, so the
@@ -344,15 +344,15 @@ Partial Public Class Form1
 
 		myTime = parm_killtime
 
-		Dim bmp As Bitmap = CType(Image.FromFile(parm_JLSgraphic.filename), Bitmap)
+		Dim bmp As Bitmap = Image.FromFile(parm_JLSgraphic.filename)
 		bmp.SetResolution(96, 96)
 		For i = 1 To parm_amount
 			' The position is kept in Doubles so fractional step sizes still move the picture. The
 			' drawn position is the rounded total, with halves going to even.
-			myX_5 += parm_x
-			myY_5 += parm_y
-			myX = Math.Round(System.Math.Round(myX_5))
-			myY = Math.Round(System.Math.Round(myY_5))
+			exactX += parm_x
+			exactY += parm_y
+			myX = Math.Round(exactX)
+			myY = Math.Round(exactY)
 			g.DrawImage(bmp, myX, myY)
 			' The stored position follows every step, so a later call starts where this one ended.
 			parm_JLSgraphic.X = myX
@@ -385,22 +385,22 @@ Partial Public Class Form1
 
 		Dim myX As Integer
 		Dim myY As Integer
-		Dim myX_5 As Double = 0 ' have to convert to double, so we can make FRACTIONAL increments, then convert back to integer for draw
-		Dim myY_5 As Double = 0
+		Dim exactX As Double = 0 ' have to convert to double, so we can make FRACTIONAL increments, then convert back to integer for draw
+		Dim exactY As Double = 0
 
-		myX_5 = parm_TORBEROSprite.X ' have to convert to double
-		myY_5 = parm_TORBEROSprite.Y ' have to convert to double
+		exactX = parm_TORBEROSprite.X ' have to convert to double
+		exactY = parm_TORBEROSprite.Y ' have to convert to double
 
 		' Only the current frame is drawn, and moving does not advance it.
 		filename = parm_TORBEROSprite.filename & "_" & LTrim(RTrim(Str(parm_TORBEROSprite.currentFrame))) & "." & parm_TORBEROSprite.extension
 
-		Dim bmp As Bitmap = CType(Image.FromFile(filename), Bitmap)
+		Dim bmp As Bitmap = Image.FromFile(filename)
 		bmp.SetResolution(96, 96)
 		For i = 1 To parm_amount
-			myX_5 += parm_x
-			myY_5 += parm_y
-			myX = Math.Round(System.Math.Round(myX_5))
-			myY = Math.Round(System.Math.Round(myY_5))
+			exactX += parm_x
+			exactY += parm_y
+			myX = Math.Round(exactX)
+			myY = Math.Round(exactY)
 			g.DrawImage(bmp, myX, myY)
 			parm_TORBEROSprite.X = myX
 			parm_TORBEROSprite.Y = myY
@@ -441,7 +441,7 @@ Partial Public Class Form1
 			myYInc += 1
 		End If
 		If parm_direction = "LEFT" Then
-			Dim bmp As Bitmap = CType(Image.FromFile(parm_JLSgraphic.filename), Bitmap)
+			Dim bmp As Bitmap = Image.FromFile(parm_JLSgraphic.filename)
 			bmp.SetResolution(96, 96)
 			' The graphic moves one pixel per step. If it is already at or past parm_until,
 			' nothing is drawn.
@@ -461,7 +461,7 @@ Partial Public Class Form1
 		End If
 
 		If parm_direction = "RIGHT" Then
-			Dim bmp As Bitmap = CType(Image.FromFile(parm_JLSgraphic.filename), Bitmap)
+			Dim bmp As Bitmap = Image.FromFile(parm_JLSgraphic.filename)
 			bmp.SetResolution(96, 96)
 			Do While parm_JLSgraphic.X < parm_until
 				g.DrawImage(bmp, parm_JLSgraphic.X + myXInc, parm_JLSgraphic.Y + myYInc)
@@ -477,7 +477,7 @@ Partial Public Class Form1
 		End If
 
 		If parm_direction = "UP" Then
-			Dim bmp As Bitmap = CType(Image.FromFile(parm_JLSgraphic.filename), Bitmap)
+			Dim bmp As Bitmap = Image.FromFile(parm_JLSgraphic.filename)
 			bmp.SetResolution(96, 96)
 			Do While parm_JLSgraphic.Y > parm_until
 				g.DrawImage(bmp, parm_JLSgraphic.X + myXInc, parm_JLSgraphic.Y + myYInc)
@@ -492,7 +492,7 @@ Partial Public Class Form1
 		End If
 
 		If parm_direction = "DOWN" Then
-			Dim bmp As Bitmap = CType(Image.FromFile(parm_JLSgraphic.filename), Bitmap)
+			Dim bmp As Bitmap = Image.FromFile(parm_JLSgraphic.filename)
 			bmp.SetResolution(96, 96)
 			Do While parm_JLSgraphic.Y < parm_until
 				g.DrawImage(bmp, parm_JLSgraphic.X + myXInc, parm_JLSgraphic.Y + myYInc)
@@ -531,9 +531,9 @@ Partial Public Class Form1
 			myXInc = 0
 			myYInc += 1
 		End If
-		Dim bmp As Bitmap = CType(Image.FromFile(parm_JLSgraphic.filename), Bitmap)
+		Dim bmp As Bitmap = Image.FromFile(parm_JLSgraphic.filename)
 		bmp.SetResolution(96, 96)
-		Dim bmp2 As Bitmap = CType(Image.FromFile(parm_g2.filename), Bitmap)
+		Dim bmp2 As Bitmap = Image.FromFile(parm_g2.filename)
 		bmp2.SetResolution(96, 96)
 		If parm_direction = "LEFT" Or parm_direction = "RIGHT" Then
 			' The loop stops only on an exact match, so parm_until must lie in the direction of
@@ -588,7 +588,7 @@ Partial Public Class Form1
 			myYInc += 1
 		End If
 		If parm_direction = "LEFT" Or parm_direction = "RIGHT" Then
-			Dim bmp As Bitmap = CType(Image.FromFile(parm_JLSgraphic.filename), Bitmap)
+			Dim bmp As Bitmap = Image.FromFile(parm_JLSgraphic.filename)
 			bmp.SetResolution(96, 96)
 			' The same exact-match rule applies, tested on the PictureBox edge. The control moves
 			' through Left and Top while the graphic is drawn on the form.
@@ -606,7 +606,7 @@ Partial Public Class Form1
 			bmp = Nothing
 		End If
 		If parm_direction = "UP" Or parm_direction = "DOWN" Then
-			Dim bmp As Bitmap = CType(Image.FromFile(parm_JLSgraphic.filename), Bitmap)
+			Dim bmp As Bitmap = Image.FromFile(parm_JLSgraphic.filename)
 			bmp.SetResolution(96, 96)
 			Do While parm_pb.Top <> parm_until
 				g.DrawImage(bmp, parm_JLSgraphic.X + myXInc, parm_JLSgraphic.Y + myYInc)
@@ -661,13 +661,13 @@ Partial Public Class Form1
 		endX += parm_adjustX
 		endY += parm_adjustY
 
-		Dim bmp As Bitmap = CType(Image.FromFile(source_JLSgraphic.filename), Bitmap)
+		Dim bmp As Bitmap = Image.FromFile(source_JLSgraphic.filename)
 		bmp.SetResolution(96, 96)
 
 		'  dx / d and dy / d steps
-		Dim xstep_5 As Double
+		Dim totalX As Double
 		Dim offsetX As Integer
-		Dim ystep_5 As Double
+		Dim totalY As Double
 		Dim offsetY As Integer
 
 		Dim delta_x As Double = endX - straightX
@@ -691,14 +691,14 @@ Partial Public Class Form1
 		y = source_JLSgraphic.Y
 
 		For i = 1 To d
-			xstep_5 += delta_x
-			ystep_5 += delta_y
+			totalX += delta_x
+			totalY += delta_y
 
 			' Offsets are rounded from the running total rather than added step by step, so
 			' rounding error never builds up. Math.Round sends halves to the even number: 0.5
 			' gives 0 and 1.5 gives 2.
-			offsetX = Math.Round(xstep_5)
-			offsetY = Math.Round(ystep_5)
+			offsetX = Math.Round(totalX)
+			offsetY = Math.Round(totalY)
 
 			source_JLSgraphic.X = x + offsetX
 			source_JLSgraphic.Y = y + offsetY
