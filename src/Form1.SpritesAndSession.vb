@@ -18,7 +18,7 @@ Partial Public Class Form1
     Private Sub move_to_TORBEROSprite(ByRef source_JLSgraphic As JLSgraphic, ByVal dest_JLSgraphic As JLSsprite, ByVal parm_side As String, ByVal parm_killtime As Double, Optional ByVal parm_adjustX As Integer = 0, Optional ByVal parm_adjustY As Integer = 0)
 
         Dim newX, newY As Integer, i As Integer, tempX, tempY As Integer
-        Dim dest_bmp As Bitmap
+        Dim source_bmp As Bitmap
         Dim g As Graphics
 
         g = Me.CreateGraphics
@@ -56,8 +56,8 @@ Partial Public Class Form1
         ' DrawImage at a point scales by the bitmap's own DPI. Forcing 96 DPI keeps the image at
         ' its pixel size on a standard-DPI screen. The file is loaded once here and reused for
         ' every step.
-        dest_bmp = CType(Image.FromFile(source_JLSgraphic.filename), Bitmap)
-        dest_bmp.SetResolution(96.0F, 96.0F)
+        source_bmp = CType(Image.FromFile(source_JLSgraphic.filename), Bitmap)
+        source_bmp.SetResolution(96.0F, 96.0F)
 
         Dim deltax, deltay As Double
         deltax = newX - tempOriginalX
@@ -93,15 +93,15 @@ Partial Public Class Form1
             source_JLSgraphic.X = tempX + intoffsetX
             source_JLSgraphic.Y = tempY + intoffsetY
 
-            g.DrawImage(dest_bmp, source_JLSgraphic.x, source_JLSgraphic.y)
+            g.DrawImage(source_bmp, source_JLSgraphic.x, source_JLSgraphic.y)
             kill_time(parm_killtime, 1)
             ' DoEvents lets the form repaint and handle key and mouse input between steps, so
             ' presses are seen during the glide.
             Application.DoEvents()
         Next
 
-        dest_bmp.Dispose()
-        dest_bmp = Nothing
+        source_bmp.Dispose()
+        source_bmp = Nothing
         g.Dispose()
         g = Nothing
     End Sub
@@ -113,7 +113,7 @@ Partial Public Class Form1
     Private Sub move_to_picturebox(ByRef source_JLSgraphic As JLSgraphic, ByVal dest_Picturebox As PictureBox, ByVal parm_side As String, ByVal parm_killtime As Double, Optional ByVal parm_adjustX As Integer = 0, Optional ByVal parm_adjustY As Integer = 0)
 
         Dim newX, newY As Integer, i As Integer, tempX, tempY As Integer
-        Dim dest_bmp As Bitmap
+        Dim source_bmp As Bitmap
         Dim g As Graphics
 
         g = Me.CreateGraphics
@@ -142,8 +142,8 @@ Partial Public Class Form1
             newY = dest_Picturebox.Top + dest_Picturebox.Height + 1
         End If
 
-        dest_bmp = CType(Image.FromFile(source_JLSgraphic.filename), Bitmap)
-        dest_bmp.SetResolution(96.0F, 96.0F)
+        source_bmp = CType(Image.FromFile(source_JLSgraphic.filename), Bitmap)
+        source_bmp.SetResolution(96.0F, 96.0F)
 
         ' The adjustments are added after the side offset, so they nudge the final resting point
         ' only.
@@ -178,13 +178,13 @@ Partial Public Class Form1
             source_JLSgraphic.X = tempX + intoffsetX
             source_JLSgraphic.Y = tempY + intoffsetY
 
-            g.DrawImage(dest_bmp, source_JLSgraphic.x, source_JLSgraphic.y)
+            g.DrawImage(source_bmp, source_JLSgraphic.x, source_JLSgraphic.y)
             kill_time(parm_killtime, 1)
             Application.DoEvents()
         Next
 
-        dest_bmp.Dispose()
-        dest_bmp = Nothing
+        source_bmp.Dispose()
+        source_bmp = Nothing
         g.Dispose()
         g = Nothing
     End Sub
@@ -315,9 +315,9 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAddStudent.Click
+    Private Sub ButtonAddStudent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAddStudent.Click
 
-        Dim temp As String
+        Dim options_fn As String
         ' The name is trimmed before the empty and duplicate checks, so names that differ only in
         ' surrounding spaces count as the same.
         TextAddStudent.Text = LTrim(RTrim(TextAddStudent.Text))
@@ -343,10 +343,10 @@ Partial Public Class Form1
         ' Ids start at 1111 and take the first number with no existing options file. Str(1111)
         ' gives " 1111", hence the trims, which yield "student_1111_options.lgn".
         idnumber = 1111
-        temp = appPath & "student_" & LTrim(RTrim(Str(idnumber))) & "_options.lgn"
-        Do While File.Exists(temp)
+        options_fn = appPath & "student_" & LTrim(RTrim(Str(idnumber))) & "_options.lgn"
+        Do While File.Exists(options_fn)
             idnumber = idnumber + 1
-            temp = appPath & "student_" & LTrim(RTrim(Str(idnumber))) & "_options.lgn"
+            options_fn = appPath & "student_" & LTrim(RTrim(Str(idnumber))) & "_options.lgn"
         Loop
 
         setStudentId = idnumber
@@ -415,7 +415,6 @@ Partial Public Class Form1
 
         Dim someSelected As Boolean
         Dim cs As CheckState
-        Dim t As String
         Dim j As Integer
         Dim infile As StreamReader
         Dim tspeed As String
@@ -426,7 +425,7 @@ Partial Public Class Form1
         ' missing file throws here, before the Try, so that error is not caught below.
         infile = New StreamReader(appPath & "aobj_initial_speed.txt")
         tspeed = infile.ReadLine
-        curtainKillCycles = CDbl(Val(tspeed))
+        curtainKillCycles = Val(tspeed)
         infile.Close()
 
         ' Starting needs at least one checked toy. Which toy is highlighted as the start toy does
@@ -442,8 +441,6 @@ Partial Public Class Form1
             MsgBox("Please check off at least one toy", vbOKOnly, "Animated Toys")
             Exit Sub
         End If
-
-        t = ""
 
         FrameLogon.Visible = False
 
@@ -804,7 +801,7 @@ Exitfor:
             Exit Sub
         End If
         Dim avgPromptResponse As Double
-        Dim t As String, myfilemode As Object, newfile As Boolean
+        Dim t As String, myfilemode As FileMode, newfile As Boolean
         Dim fs1, fs2 As FileStream, sw1, sw2 As StreamWriter
         Dim fn As String
 
@@ -821,7 +818,7 @@ Exitfor:
         End If
 
         ' FileMode.Append is only allowed with write-only access, which both streams use.
-        fs1 = New FileStream(fn, CType(myfilemode, FileMode), _
+        fs1 = New FileStream(fn, myfilemode, _
                              FileAccess.Write, FileShare.Write)
 
         sw1 = New StreamWriter(fs1)
@@ -870,7 +867,7 @@ Exitfor:
             newfile = True
         End If
 
-        fs2 = New FileStream(fn, CType(myfilemode, FileMode), _
+        fs2 = New FileStream(fn, myfilemode, _
                              FileAccess.Write, FileShare.Write)
 
         sw2 = New StreamWriter(fs2)
