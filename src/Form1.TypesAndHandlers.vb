@@ -154,11 +154,11 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub RadioBackgroundMusic_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioBackgroundMusicON.CheckedChanged
+    Private Sub RadioBackgroundMusicON_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioBackgroundMusicON.CheckedChanged
 
     End Sub
 
-    Private Sub RadioButton1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioBackgroundMusicOFF.CheckedChanged
+    Private Sub RadioBackgroundMusicOFF_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioBackgroundMusicOFF.CheckedChanged
 
     End Sub
 
@@ -307,7 +307,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' menuLooping is Boolean, so 1 stores True. RadioMenuNoLoop stores 0, which becomes False.
     ''' </summary>
-    Private Sub RadioButton7_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioMenuLoop.CheckedChanged
+    Private Sub RadioMenuLoop_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioMenuLoop.CheckedChanged
         menuLooping = 1
     End Sub
 
@@ -525,7 +525,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub RadioTwoSwitchNoLoop_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioTwoSwitches.CheckedChanged
+    Private Sub RadioTwoSwitches_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioTwoSwitches.CheckedChanged
 
 
     End Sub

@@ -46,11 +46,11 @@ Module Settings
     Function Student_id(ByVal parm_studentname As String) As Integer
 
         Dim DirInfo As DirectoryInfo
-        Dim FileInfo As FileInfo()
+        Dim student_files As FileInfo()
 
         Dim student_file_info As FileInfo
         Dim rw_id As Integer
-        Dim rw_name As String
+        Dim rw_line As String
         Dim sr As StreamReader
 
         ' **** READ ALL THE SETTINGS.LGN FILES IN THE DIRIECTORY AND FIND OUT WHICH FILE HAS THE 
@@ -59,19 +59,19 @@ Module Settings
         DirInfo = New DirectoryInfo(appPath)
         ' Returns 0 when no file's first line matches exactly, and the match is case sensitive.
         ' setStudentName is left holding the last name read.
-        FileInfo = DirInfo.GetFiles("student_*_options.lgn")
+        student_files = DirInfo.GetFiles("student_*_options.lgn")
 
-        For Each student_file_info In FileInfo
+        For Each student_file_info In student_files
             sr = New StreamReader(student_file_info.FullName)
 
             ' *** READ THE NAME AND CONTINUE READING FILES UNTIL YOU FOUND THE ONE YOU WANT
-            rw_name = sr.ReadLine
-            setStudentName = rw_name
+            rw_line = sr.ReadLine
+            setStudentName = rw_line
             If (parm_studentname = setStudentName) Then
-                rw_name = sr.ReadLine
+                rw_line = sr.ReadLine
 
                 ' Val gives 0 for text that does not start with a number.
-                rw_id = Val(rw_name)
+                rw_id = Val(rw_line)
                 Student_id = rw_id
                 sr.Close()
                 Exit For
@@ -88,11 +88,11 @@ Module Settings
         ' CORRECT STUDENT NAME AND POPULATE APPROPRIATE SETTING VARIABLES
 
         Dim DirInfo As DirectoryInfo
-        Dim FileInfo As FileInfo()
+        Dim student_files As FileInfo()
 
         Dim student_file_info As FileInfo
         Dim file_student_name As String
-        Dim rw_name As String
+        Dim rw_line As String
         Dim sr As StreamReader
         Dim i As Integer
 
@@ -100,47 +100,47 @@ Module Settings
         ' CORRECT STUDENT NAME
 
         DirInfo = New DirectoryInfo(appPath)
-        FileInfo = DirInfo.GetFiles("student_*_options.lgn")
+        student_files = DirInfo.GetFiles("student_*_options.lgn")
 
-        For Each student_file_info In FileInfo
+        For Each student_file_info In student_files
             sr = New StreamReader(student_file_info.FullName)
 
 
-            rw_name = sr.ReadLine
-            file_student_name = rw_name
+            rw_line = sr.ReadLine
+            file_student_name = rw_line
 
             If (parm_studentName = file_student_name) Then
 
-                rw_name = sr.ReadLine
-                setStudentId = Val(rw_name)
+                rw_line = sr.ReadLine
+                setStudentId = Val(rw_line)
 
-                rw_name = sr.ReadLine
-                setKillCycles = Val(rw_name)
+                rw_line = sr.ReadLine
+                setKillCycles = Val(rw_line)
 
-                rw_name = sr.ReadLine
+                rw_line = sr.ReadLine
                 ' These plain assignments convert implicitly and, unlike Val, throw on a line that
                 ' is not a number.
-                setBackgroundMusic = rw_name
+                setBackgroundMusic = rw_line
 
-                rw_name = sr.ReadLine
-                setSwitchImageNumber = rw_name
+                rw_line = sr.ReadLine
+                setSwitchImageNumber = rw_line
 
-                rw_name = sr.ReadLine
-                customSwitchImageFileName = rw_name
+                rw_line = sr.ReadLine
+                customSwitchImageFileName = rw_line
 
-                rw_name = sr.ReadLine
-                setSwitchInterval = rw_name
+                rw_line = sr.ReadLine
+                setSwitchInterval = rw_line
 
-                rw_name = sr.ReadLine
-                setStudentSwitches = rw_name
+                rw_line = sr.ReadLine
+                setStudentSwitches = rw_line
 
                 For i = 1 To 7
-                    rw_name = sr.ReadLine
-                    setAudioPrompt(i) = Val(rw_name)
+                    rw_line = sr.ReadLine
+                    setAudioPrompt(i) = Val(rw_line)
                 Next
 
-                rw_name = sr.ReadLine
-                setWaitForPrompt = rw_name
+                rw_line = sr.ReadLine
+                setWaitForPrompt = rw_line
 
             End If
             ' Every file is read, so if two files share a name, the last one read supplies the
