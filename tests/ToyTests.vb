@@ -1,10 +1,10 @@
 Public Class ToyTests
 
-    ' A student at a low speed (1000 kill cycles) with background music, a prompt every second,
-    ' presses taken at any time, all seven audio prompts and one switch, or two.
-    Public Shared Sub AddPlayer(Optional ByVal switches As String = "1")
+    ' A student at a low speed (1000 kill cycles, or the given number) with background music, a
+    ' prompt every second, presses taken at any time, all seven audio prompts and one switch, or two.
+    Public Shared Sub AddPlayer(Optional ByVal switches As String = "1", Optional ByVal speed As String = "1000")
         File.WriteAllLines(Harness.Folder & "student_1112_options.lgn",
-            {"Player", "1112", "1000", "1", "1", "", "1", switches, "1", "1", "1", "1", "1", "1", "1", "2"})
+            {"Player", "1112", speed, "1", "1", "", "1", switches, "1", "1", "1", "1", "1", "1", "1", "2"})
     End Sub
 
     ' Logs the player on, checks the given toys, starts with the first of them and plays one pass.
@@ -73,11 +73,13 @@ Public Class ToyTests
     End Sub
 
     ' Each of the five presses of the marbles swings a mallet: the fifth too plays its step
-    ' before the toy is over.
+    ' before the toy is over. At 100000 kill cycles a pixel, the fifth step's 1800 or so waits are
+    ' some 180 million empty loop steps: longer than three ticks of the key timer on any machine,
+    ' however fast it draws.
     <Fact>
     Public Sub MarblesPlayAStepOnEachOfTheirFivePresses()
         Harness.Run(Sub(h)
-                        AddPlayer()
+                        AddPlayer(speed:="100000")
                         Dim ticksAfterTheFifthPress = 0
                         Play(h, Function()
                                     If globvars.statsNumGoodPresses = 5 AndAlso globvars.statsNumToys = 0 Then ticksAfterTheFifthPress += 1
